@@ -1,0 +1,70 @@
+Imports CModule
+Imports System.Data.SQLite
+
+Public Class dlgExportAnagrafiche
+    Public iscritto As ia_user
+    ''' <summary>
+    ''' The path is built from Folder.Report when the dialog is created.
+    ''' </summary>
+    Private Inipath As String = String.Format("{0}\exports.ini", Folder.Report)
+
+    ''' <summary>
+    ''' Stays True unless Conferma is clicked, so closing any other way gives Cancel.
+    ''' </summary>
+    Private annullato As Boolean = True
+
+    Private Sub dlgExportAnagrafiche_Load(sender As Object, e As System.EventArgs) Handles MyBase.Load
+        Me.Icon = APP.Icon
+        LoadFromIni()
+        ' Values from the ini replace whatever the caller set in these properties before showing
+        ' the dialog.
+        ckb_iscrizione.Checked = StampaIscrizione
+        ckb_certificato.Checked = StampaCertificato
+        ckb_abbonamenti.Checked = StampaAbbonamenti
+    End Sub
+
+    Public Property StampaIscrizione As Boolean
+    Public Property StampaCertificato As Boolean
+    Public Property StampaAbbonamenti As Boolean
+
+    Private Sub LoadFromIni()
+        ' A missing key defaults to True. CStr writes "True"/"False", which CBool reads back.
+        StampaIscrizione = CBool(IniCommands.Read("Utente", "Iscrizione", True, Inipath))
+        StampaCertificato = CBool(IniCommands.Read("Utente", "Certificato", True, Inipath))
+        StampaAbbonamenti = CBool(IniCommands.Read("Utente", "Abbonamenti", True, Inipath))
+    End Sub
+
+    Private Sub SaveToIni()
+        IniCommands.Write("Utente", "Iscrizione", CStr(StampaIscrizione), Inipath)
+        IniCommands.Write("Utente", "Certificato", CStr(StampaCertificato), Inipath)
+        IniCommands.Write("Utente", "Abbonamenti", CStr(StampaAbbonamenti), Inipath)
+    End Sub
+
+    Private Sub Conferma_Click(sender As Object, e As System.EventArgs) Handles Conferma.Click
+        annullato = False
+        StampaIscrizione = ckb_iscrizione.Checked
+        StampaCertificato = ckb_certificato.Checked
+        StampaAbbonamenti = ckb_abbonamenti.Checked
+        SaveToIni()
+
+        Dim tAz As Task
+        tAz = Task.Run(Sub()
+                           Using CN As SQLiteConnection = NewCN()
+                               pdf_anagrafica(CN, iscritto.id, StampaIscrizione, StampaCertificato, StampaAbbonamenti)
+                           End Using
+                       End Sub)
+
+        ' Blocks the UI for at most 15 s. If the task is still running, OK is returned while the
+        ' PDF goes on being built. A failure within that time is rethrown as AggregateException.
+        tAz.Wait(15000)
+        DialogResult = DialogResult.OK
+    End Sub
+
+    Private Sub dlgExportAnagrafiche_FormClosing(sender As Object, e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
+        If Not annullato Then
+            DialogResult = DialogResult.OK
+        Else
+            DialogResult = DialogResult.Cancel
+        End If
+    End Sub
+End Class

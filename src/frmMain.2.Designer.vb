@@ -1,0 +1,55 @@
+Partial Class frmMain
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents txUserCitta As TextBox
+    Friend WithEvents lUserNascita As Label
+    Friend WithEvents lUserCitta As Label
+    Friend WithEvents dUserNascita As DateTimePicker
+    Friend WithEvents txUserProv As TextBox
+    Friend WithEvents lUserProv As Label
+    Friend WithEvents UserAbbCanc As Button
+    Friend WithEvents UserAbbAdd As Button
+    Friend WithEvents UserPagShow As Button
+    Friend WithEvents listUser_Abb As ListView
+    Friend WithEvents colUserAbb_desc As ColumnHeader
+    Friend WithEvents colUserAbb_scad As ColumnHeader
+    Friend WithEvents UserPagAdd As Button
+    Friend WithEvents user_allegatiAdd As Button
+    Friend WithEvents user_allegatiShow As Button
+    Friend WithEvents labUtente_FileAllegati As Label
+    Friend WithEvents tabDiscipline As TabPage
+    Friend WithEvents DiscNuovo As Button
+    Friend WithEvents groupDisciplina As GroupBox
+    Friend WithEvents panPic As Panel
+    Friend WithEvents pictDiscSel As PictureBox
+    Friend WithEvents discCanc As Button
+    Friend WithEvents discAnnulla As Button
+    Friend WithEvents discSalva As Button
+    Friend WithEvents groupDiscAbb As GroupBox
+    Friend WithEvents listDiscAbb As ListView
+    Friend WithEvents groupDiscUtenti As GroupBox
+    Friend WithEvents listDiscUtenti As ListView
+    Friend WithEvents groupDiscIco As GroupBox
+    Friend WithEvents txDiscDesc As TextBox
+    Friend WithEvents Label14 As Label
+    Friend WithEvents listDiscipline As ListView
+    Friend WithEvents tabAbbonamenti As TabPage
+    Friend WithEvents AbbNuovo As Button
+    Friend WithEvents groupAbbonamento As GroupBox
+    Friend WithEvents AbbAnnulla As Button
+    Friend WithEvents AbbSalva As Button
+    Friend WithEvents AbbIscritti As Button
+    Friend WithEvents AbbCanc As Button
+    Friend WithEvents groupAbbPeriodo As GroupBox
+    Friend WithEvents comboPeriodo As ComboBox
+    Friend WithEvents numDurata As NumericUpDown
+    Friend WithEvents groupAbb_DiscSel As GroupBox
+    Friend WithEvents AbbSalvaDisc As Button
+    Friend WithEvents pictAbb_DiscSel As PictureBox
+    Friend WithEvents numDiscImporto As NumericUpDown
+    Friend WithEvents labAbbDiscValuta As Label
+    Friend WithEvents listAbb_discipline As ListView
+    Friend WithEvents AbbDiscipline As Button
+    Friend WithEvents GroupBox10 As GroupBox
+    Friend WithEvents radioAbb_inattivo As RadioButton
+End Class

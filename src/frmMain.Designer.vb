@@ -1,0 +1,60 @@
+Partial Class frmMain
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents tipMain As System.Windows.Forms.ToolTip
+    Friend WithEvents tabStrumenti As System.Windows.Forms.TabPage
+    Friend WithEvents Button9 As System.Windows.Forms.Button
+    Friend WithEvents Button1 As System.Windows.Forms.Button
+    Friend WithEvents strumenti_puliziaCartelle As System.Windows.Forms.Button
+    Friend WithEvents ApriFolder As System.Windows.Forms.Button
+    Friend WithEvents tabLettori As System.Windows.Forms.TabPage
+    Friend WithEvents tabUtenti As System.Windows.Forms.TabPage
+    Friend WithEvents UtentiCerca_pulisci As System.Windows.Forms.Button
+    Friend WithEvents pictUtenteCerca As System.Windows.Forms.PictureBox
+    Friend WithEvents NewUser As System.Windows.Forms.Button
+    Friend WithEvents txUtenti_Cerca As System.Windows.Forms.TextBox
+    Friend WithEvents listUtenti As System.Windows.Forms.ListView
+    Friend WithEvents colID As System.Windows.Forms.ColumnHeader
+    Friend WithEvents colNome As System.Windows.Forms.ColumnHeader
+    Friend WithEvents colStato As System.Windows.Forms.ColumnHeader
+    Friend WithEvents UserAccessi As System.Windows.Forms.Button
+    Friend WithEvents UserFotoFile As System.Windows.Forms.Button
+    Friend WithEvents linkCertNote As System.Windows.Forms.LinkLabel
+    Friend WithEvents UserCertList As System.Windows.Forms.Button
+    Friend WithEvents pictDottore As System.Windows.Forms.PictureBox
+    Friend WithEvents labCertData As System.Windows.Forms.Label
+    Friend WithEvents labCertScadenza As System.Windows.Forms.Label
+    Friend WithEvents Label12 As System.Windows.Forms.Label
+    Friend WithEvents Label11 As System.Windows.Forms.Label
+    Friend WithEvents UserCertAdd As System.Windows.Forms.Button
+    Friend WithEvents labUtente_certificato As System.Windows.Forms.Label
+    Friend WithEvents UserCertAllega As System.Windows.Forms.Button
+    Friend WithEvents pictCapture As System.Windows.Forms.PictureBox
+    Friend WithEvents UserFotoWebCam As System.Windows.Forms.Button
+    Friend WithEvents DelUser As System.Windows.Forms.Button
+    Friend WithEvents lUserNaz As System.Windows.Forms.Label
+    Friend WithEvents txUserNaz As System.Windows.Forms.TextBox
+    Friend WithEvents Label9 As System.Windows.Forms.Label
+    Friend WithEvents txUserPsw As System.Windows.Forms.TextBox
+    Friend WithEvents Label6 As System.Windows.Forms.Label
+    Friend WithEvents UserAnnulla As System.Windows.Forms.Button
+    Friend WithEvents txUserCognome As System.Windows.Forms.TextBox
+    Friend WithEvents txUserCard As System.Windows.Forms.TextBox
+    Friend WithEvents UserSalva As System.Windows.Forms.Button
+    Friend WithEvents lUserMail As System.Windows.Forms.Label
+    Friend WithEvents lUserCognome As System.Windows.Forms.Label
+    Friend WithEvents txUserMail As System.Windows.Forms.TextBox
+    Friend WithEvents lUserTel2 As System.Windows.Forms.Label
+    Friend WithEvents txUserNome As System.Windows.Forms.TextBox
+    Friend WithEvents txUserTel2 As System.Windows.Forms.TextBox
+    Friend WithEvents lUserNome As System.Windows.Forms.Label
+    Friend WithEvents lUserTel1 As System.Windows.Forms.Label
+    Friend WithEvents txUserIndirizzo As System.Windows.Forms.TextBox
+    Friend WithEvents txUserTel1 As System.Windows.Forms.TextBox
+    Friend WithEvents lUserIndirizzo As System.Windows.Forms.Label
+    Friend WithEvents txUserCap As System.Windows.Forms.TextBox
+    Friend WithEvents cUserSesso As System.Windows.Forms.ComboBox
+    Friend WithEvents lUserCap As System.Windows.Forms.Label
+    Friend WithEvents lUserSesso As System.Windows.Forms.Label
+
+End Class
