@@ -29,15 +29,15 @@ Public Class dlgExportAnagrafiche
 
     Private Sub LoadFromIni()
         ' A missing key defaults to True. CStr writes "True"/"False", which CBool reads back.
-        StampaIscrizione = CBool(IniCommands.Read("Utente", "Iscrizione", True, Inipath))
-        StampaCertificato = CBool(IniCommands.Read("Utente", "Certificato", True, Inipath))
-        StampaAbbonamenti = CBool(IniCommands.Read("Utente", "Abbonamenti", True, Inipath))
+        StampaIscrizione = CBool(Ini.Read("Utente", "Iscrizione", True, Inipath))
+        StampaCertificato = CBool(Ini.Read("Utente", "Certificato", True, Inipath))
+        StampaAbbonamenti = CBool(Ini.Read("Utente", "Abbonamenti", True, Inipath))
     End Sub
 
     Private Sub SaveToIni()
-        IniCommands.Write("Utente", "Iscrizione", CStr(StampaIscrizione), Inipath)
-        IniCommands.Write("Utente", "Certificato", CStr(StampaCertificato), Inipath)
-        IniCommands.Write("Utente", "Abbonamenti", CStr(StampaAbbonamenti), Inipath)
+        Ini.Write("Utente", "Iscrizione", CStr(StampaIscrizione), Inipath)
+        Ini.Write("Utente", "Certificato", CStr(StampaCertificato), Inipath)
+        Ini.Write("Utente", "Abbonamenti", CStr(StampaAbbonamenti), Inipath)
     End Sub
 
     Private Sub Conferma_Click(sender As Object, e As System.EventArgs) Handles Conferma.Click

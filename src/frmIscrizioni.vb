@@ -17,7 +17,7 @@ Public Class frmIscrizioni
         Dim dt As DataTable = FillFromDA("SELECT ID,Cognome || ' ' || Nome AS NomeCompleto FROM Utenti WHERE Stato <> 2 ORDER BY Cognome,Nome,ID")
         For Each dr As DataRow In dt.Rows
             Dim str As String = dr("ID").ToString & ": " & dr("NomeCompleto").ToString
-            cUtenti.AddComboItem(str, CInt(dr("ID")))
+            AddComboItem(cUtenti, str, CInt(dr("ID")))
             If user IsNot Nothing AndAlso dr("ID") = user.id Then
                 defValue = str
                 Me.Text = dr("NomeCompleto").ToString & " - " & Me.Text

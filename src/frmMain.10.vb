@@ -190,7 +190,7 @@ Partial Public Class frmMain
                 ' These models get 4000 ms instead of 2000 ms.
                 If wdev.Type = ts_devices.Nebula_4 Or wdev.Type = ts_devices.Nebula_4_Mini Or wdev.Type = ts_devices.JOY_4 Then tcpTimeOut = 4000
                 ' AndAlso means no connection is tried with an invalid IP.
-                If wdev.ValidateIP AndAlso wdev(tcpTimeOut) Then
+                If wdev.ValidateIP AndAlso wdev.Ping(tcpTimeOut) Then
                     Return True
                 Else
                     Return False

@@ -173,7 +173,7 @@ Partial Public Class frmMain
             End If
         End If
 
-        popolaGroupUtente(Nothing)
+        popolaGroupUtente(user:=Nothing)
         txUserCognome.Focus()
 
     End Sub

@@ -4,7 +4,7 @@ Imports System.Data.SQLite
 Imports CModule
 Imports ToolKit
 
-Module mdlClass
+Public Module mdlClass
 #Region "enum"
     ''' <summary>
     ''' The values of these enums are stored in the Stato and CosaPag columns and compared in SQL,

@@ -184,7 +184,7 @@ Module mdlComune
             devices_shared.init_devices_sockets(False, True, True)
             tsglobal.Iapp = APP
 
-            iniPath = String.Format("{0}wellness.ini", Folder.App)
+            Ini.iniPath = String.Format("{0}wellness.ini", Folder.App)
 
             APP.Database.Load()
             sqlite.ConnectionString = APP.Database.GetConnectionString(mdlClass.App_Database.dbmode.file)
