@@ -183,7 +183,7 @@ Partial Public Class frmMain
 
     Private Function pingTerm(wdev As w_device) As Boolean
         ' Disabled readers count as unreachable without any attempt.
-        If wdev.stato = TER_SER_STATUS.DISABILITATO Then Return False
+        If wdev.stato = device_states.undefined Then Return False
         Select Case wdev.Mode
             Case TS.TCPIP
                 Dim tcpTimeOut As Integer = 2000

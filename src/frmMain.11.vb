@@ -10,7 +10,7 @@ Partial Public Class frmMain
         Try
             Dim dev As New w_device(cn, SEL_Term_ID)
             ' Returns before any UI change when the reader record does not exist.
-            If dev.stato = device_stato.notexixts Then Return False 'Il lettore non esiste
+            If dev.stato = device_states.undefined Then Return False 'Il lettore non esiste
             Cursor.Current = Cursors.WaitCursor
             'Stabilisce se c'è la connessione
             Dim isOk As Boolean

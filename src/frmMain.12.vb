@@ -38,11 +38,11 @@ Partial Public Class frmMain
 
             Select Case True            'Mi semplifica l'uso di condizioni multiple nel Select Case del tipo devList_AV.Contains(dev.Type)
                 Case devList_CV.Contains(dev.Type)
-                    Return If(dev.Connect(True, False, 750), device_state_icon.online, device_state_icon.conn_error_red)
+                    Return If(dev.Connect(True, False, 750), device_state_icon.conn_ok, device_state_icon.conn_error_red)
                 Case devList_AV.Contains(dev.Type)
-                    Return If(dev.Connect(False, False, 750), device_state_icon.online, device_state_icon.conn_error_red)
+                    Return If(dev.Connect(False, False, 750), device_state_icon.conn_ok, device_state_icon.conn_error_red)
                 Case devList_AVCom.Contains(dev.Type)
-                    Return If(dev.Connect(False, False, 750), device_state_icon.online, device_state_icon.conn_error_red)
+                    Return If(dev.Connect(False, False, 750), device_state_icon.conn_ok, device_state_icon.conn_error_red)
                 Case Else       '=> devList_AltriTerm
                     'N.B. su ts_devices.EasyNeu NON va emesso il Connect() perché il socket cosi aperto non viene più liberato... (altrimenti andrebbe aggiunta una funzione mirata per simili dispositivi)
                     Return device_state_icon.not_yet_pinged     'Resta Giallo (non verificabile), ma non rosso!

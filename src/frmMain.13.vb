@@ -108,7 +108,7 @@ Partial Public Class frmMain
         End Using
     End Function
 
-    Friend Shared Function pdf_scheda(ByVal idUserAbb As Integer, ByRef cn As SQLiteConnection) As Boolean
+    Friend Overloads Shared Function pdf_scheda(ByVal idUserAbb As Integer, ByRef cn As SQLiteConnection) As Boolean
         ' ricever idUserAbbonato e lo stampa su PDF
 
         If (idUserAbb = 0) Then Return False
@@ -129,7 +129,7 @@ Partial Public Class frmMain
             Dim line As New LineSeparator()
             line.LineWidth = 0.5
 
-            Dim chk As New Chunk("X", New Font(Font.FontFamily.HELVETICA, 9, Font.BOLD))
+            Dim chk As New Chunk("X", New Font(iTextSharp.text.Font.HELVETICA, 9, iTextSharp.text.Font.BOLD))
             Dim doc As New Document(iTextSharp.text.PageSize.A4, 10, 10, 10, 10)
             Dim nomePDF As Pdf.PdfWriter = PdfWriter.GetInstance(doc, New FileStream(nomeFile, FileMode.Create))
 
@@ -161,7 +161,7 @@ Partial Public Class frmMain
                 idStruttura = CInt(rS("ID"))
 
                 ' nome struttura
-                txt = New Phrase(rS("Descrizione"), New Font(Font.FontFamily.HELVETICA, 11, Font.BOLD, BaseColor.BLUE))
+                txt = New Phrase(rS("Descrizione"), New Font(iTextSharp.text.Font.HELVETICA, 11, iTextSharp.text.Font.BOLD, BaseColor.BLUE))
                 par.Add(txt)
 
                 ' indirizzo
@@ -186,7 +186,7 @@ Partial Public Class frmMain
                     Else
                         ss = indirizzo
                     End If
-                    txt = New Phrase(ss, New Font(Font.FontFamily.HELVETICA, 8))
+                    txt = New Phrase(ss, New Font(iTextSharp.text.Font.HELVETICA, 8))
                     par.Add(txt)
                 End If
 
@@ -201,7 +201,7 @@ Partial Public Class frmMain
                     Else
                         ss = vbCrLf & "Fax " & fax
                     End If
-                    txt = New Phrase(ss, New Font(Font.FontFamily.HELVETICA, 8))
+                    txt = New Phrase(ss, New Font(iTextSharp.text.Font.HELVETICA, 8))
                     par.Add(txt)
                 End If
 
@@ -216,7 +216,7 @@ Partial Public Class frmMain
                     Else
                         ss = vbCrLf & eMail
                     End If
-                    txt = New Phrase(ss, New Font(Font.FontFamily.HELVETICA, 8))
+                    txt = New Phrase(ss, New Font(iTextSharp.text.Font.HELVETICA, 8))
                     par.Add(txt)
                 End If
 
@@ -227,7 +227,7 @@ Partial Public Class frmMain
             If (idStruttura > 0 AndAlso File.Exists(Folder.Img & idStruttura & ".jpg")) Then
                 img = Image.GetInstance(Folder.Img & idStruttura & ".jpg")
             Else
-                img = Image.GetInstance(My.Resources.fondo_wellness, System.Drawing.Imaging.ImageFormat.Jpeg)
+                img = Image.GetInstance(ImgBytes(My.Resources.fondo_wellness, System.Drawing.Imaging.ImageFormat.Jpeg))
             End If
 
             ' logo
@@ -252,7 +252,7 @@ Partial Public Class frmMain
             '**********************************************************************************************************
             ' PARTE CONTENUTO
             '**********************************************************************************************************
-            par = New Paragraph("Scheda Abbonamento n." & idUserAbb, New Font(Font.FontFamily.HELVETICA, 10, Font.BOLD, BaseColor.BLUE))
+            par = New Paragraph("Scheda Abbonamento n." & idUserAbb, New Font(iTextSharp.text.Font.HELVETICA, 10, iTextSharp.text.Font.BOLD, BaseColor.BLUE))
             par.SpacingAfter = 7
             doc.Add(par)
             doc.Add(line)
@@ -273,58 +273,58 @@ Partial Public Class frmMain
             Dim rr As DataRow = Qrr.Rows(0)
 
             ' utente
-            txt = New Phrase("Iscritto:", New Font(Font.FontFamily.HELVETICA, 9))
+            txt = New Phrase("Iscritto:", New Font(iTextSharp.text.Font.HELVETICA, 9))
             cella = New PdfPCell(txt)
             cella.Border = 0
             st.AddCell(cella)
-            txt = New Phrase(rr("NomeUtente"), New Font(Font.FontFamily.HELVETICA, 9, Font.BOLD))
+            txt = New Phrase(rr("NomeUtente"), New Font(iTextSharp.text.Font.HELVETICA, 9, iTextSharp.text.Font.BOLD))
             cella = New PdfPCell(txt)
             cella.Border = 0
             cella.Colspan = 4
             st.AddCell(cella)
 
             ' abbonamento
-            txt = New Phrase("Tipologia:", New Font(Font.FontFamily.HELVETICA, 9))
+            txt = New Phrase("Tipologia:", New Font(iTextSharp.text.Font.HELVETICA, 9))
             cella = New PdfPCell(txt)
             cella.Border = 0
             st.AddCell(cella)
-            txt = New Phrase(rr("Descrizione"), New Font(Font.FontFamily.HELVETICA, 9, Font.BOLD))
+            txt = New Phrase(rr("Descrizione"), New Font(iTextSharp.text.Font.HELVETICA, 9, iTextSharp.text.Font.BOLD))
             cella = New PdfPCell(txt)
             cella.Border = 0
             cella.Colspan = 4
             st.AddCell(cella)
 
             ' validità
-            txt = New Phrase("Inizio validità:", New Font(Font.FontFamily.HELVETICA, 9))
+            txt = New Phrase("Inizio validità:", New Font(iTextSharp.text.Font.HELVETICA, 9))
             cella = New PdfPCell(txt)
             cella.Border = 0
             st.AddCell(cella)
             ' The stored date is parsed with CDate under the current culture, then always printed
             ' day first.
-            txt = New Phrase(Format(CDate(rr("DataInizio").ToString), "dd/MM/yyyy"), New Font(Font.FontFamily.HELVETICA, 9, Font.BOLD))
+            txt = New Phrase(Format(CDate(rr("DataInizio").ToString), "dd/MM/yyyy"), New Font(iTextSharp.text.Font.HELVETICA, 9, iTextSharp.text.Font.BOLD))
             cella = New PdfPCell(txt)
             cella.Border = 0
             cella.Colspan = 4
             st.AddCell(cella)
 
-            txt = New Phrase("Fine validità:", New Font(Font.FontFamily.HELVETICA, 9))
+            txt = New Phrase("Fine validità:", New Font(iTextSharp.text.Font.HELVETICA, 9))
             cella = New PdfPCell(txt)
             cella.Border = 0
             st.AddCell(cella)
-            txt = New Phrase(Format(CDate(rr("DataFine").ToString), "dd/MM/yyyy"), New Font(Font.FontFamily.HELVETICA, 9, Font.BOLD))
+            txt = New Phrase(Format(CDate(rr("DataFine").ToString), "dd/MM/yyyy"), New Font(iTextSharp.text.Font.HELVETICA, 9, iTextSharp.text.Font.BOLD))
             cella = New PdfPCell(txt)
             cella.Border = 0
             cella.Colspan = 4
             st.AddCell(cella)
 
             ' importo
-            txt = New Phrase("Importo:", New Font(Font.FontFamily.HELVETICA, 10))
+            txt = New Phrase("Importo:", New Font(iTextSharp.text.Font.HELVETICA, 10))
             cella = New PdfPCell(txt)
             cella.PaddingTop = 10
             cella.Border = 0
             st.AddCell(cella)
             ' The currency symbol comes before the amount, for example "€ 45,00".
-            txt = New Phrase(String.Format("{0} {1}", valuta.Selected, scriviDecimali(rr("Importo").ToString)), New Font(Font.FontFamily.HELVETICA, 10, Font.BOLD))
+            txt = New Phrase(String.Format("{0} {1}", valuta.Selected, scriviDecimali(rr("Importo").ToString)), New Font(iTextSharp.text.Font.HELVETICA, 10, iTextSharp.text.Font.BOLD))
             cella = New PdfPCell(txt)
             cella.PaddingTop = 10
             cella.Border = 0
@@ -336,9 +336,9 @@ Partial Public Class frmMain
 
             par = New Paragraph()
             par.SpacingAfter = 10
-            txt = New Phrase("NOTE" & vbCrLf, New Font(Font.FontFamily.HELVETICA, 8, Font.BOLD + Font.ITALIC, BaseColor.DARK_GRAY))
+            txt = New Phrase("NOTE" & vbCrLf, New Font(iTextSharp.text.Font.HELVETICA, 8, iTextSharp.text.Font.BOLD + iTextSharp.text.Font.ITALIC, BaseColor.DarkGray))
             par.Add(txt)
-            txt = New Phrase(rr("Note").ToString, New Font(Font.FontFamily.HELVETICA, 8))
+            txt = New Phrase(rr("Note").ToString, New Font(iTextSharp.text.Font.HELVETICA, 8))
             par.Add(txt)
             doc.Add(par)
             doc.Add(line)
@@ -350,7 +350,7 @@ Partial Public Class frmMain
 
             If (qrD.Rows.Count > 0) Then
 
-                par = New Paragraph("DISCIPLINE" & vbCrLf, New Font(Font.FontFamily.HELVETICA, 8, Font.BOLD + Font.ITALIC, BaseColor.DARK_GRAY))
+                par = New Paragraph("DISCIPLINE" & vbCrLf, New Font(iTextSharp.text.Font.HELVETICA, 8, iTextSharp.text.Font.BOLD + iTextSharp.text.Font.ITALIC, BaseColor.DarkGray))
                 par.SpacingBefore = 5
                 doc.Add(par)
 
@@ -364,7 +364,7 @@ Partial Public Class frmMain
                 Dim nR As Short = 0
                 For Each r As DataRow In qrD.Rows
                     nR += 1
-                    img = Image.GetInstance(listaIco.Images(r("Ico")), System.Drawing.Imaging.ImageFormat.Png)
+                    img = Image.GetInstance(ImgBytes(listaIco.Images(r("Ico")), System.Drawing.Imaging.ImageFormat.Png))
                     img.ScaleToFit(16, 16)
                     cella = New PdfPCell(img)
                     cella.Border = 0
@@ -372,7 +372,7 @@ Partial Public Class frmMain
                     cella.PaddingBottom = 2
                     st.AddCell(cella)
 
-                    txt = New Phrase(r("Descrizione"), New Font(Font.FontFamily.HELVETICA, 9, Font.BOLD))
+                    txt = New Phrase(r("Descrizione"), New Font(iTextSharp.text.Font.HELVETICA, 9, iTextSharp.text.Font.BOLD))
                     cella = New PdfPCell(txt)
                     cella.Border = 0
                     cella.Colspan = 4

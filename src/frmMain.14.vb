@@ -75,7 +75,7 @@ Partial Public Class frmMain
             separ.LineWidth = 0.5
 
             'Crea un chunk separatore
-            barGrigia = New Chunk("X", New iTextSharp.text.Font(iTextSharp.text.Font.FontFamily.HELVETICA, 9, iTextSharp.text.Font.BOLD))
+            barGrigia = New Chunk("X", New iTextSharp.text.Font(iTextSharp.text.Font.HELVETICA, 9, iTextSharp.text.Font.BOLD))
 
             'Apre documento 
             doc = New Document(PageSize.A4, 10, 10, 10, 10)
@@ -101,7 +101,7 @@ Partial Public Class frmMain
             doc.Add(separ)
 
 
-            paragrafo = New Paragraph("RAPPORTO GIORNALIERO del " & Format(giorno, "dd/MM/yyyy"), New iTextSharp.text.Font(iTextSharp.text.Font.FontFamily.HELVETICA, 10, iTextSharp.text.Font.BOLD, BaseColor.BLUE))
+            paragrafo = New Paragraph("RAPPORTO GIORNALIERO del " & Format(giorno, "dd/MM/yyyy"), New iTextSharp.text.Font(iTextSharp.text.Font.HELVETICA, 10, iTextSharp.text.Font.BOLD, BaseColor.BLUE))
             paragrafo.SpacingAfter = 7
             doc.Add(paragrafo)
 
@@ -122,7 +122,7 @@ Partial Public Class frmMain
             fasciaBLK = 1
 
             'GESTIONE Fascia MATTINA
-            cella = New PdfPCell(New Phrase("INGRESSI MATTUTINI (entro le 12:00)", New iTextSharp.text.Font(iTextSharp.text.Font.FontFamily.HELVETICA, 9, iTextSharp.text.Font.BOLD, BaseColor.BLUE)))
+            cella = New PdfPCell(New Phrase("INGRESSI MATTUTINI (entro le 12:00)", New iTextSharp.text.Font(iTextSharp.text.Font.HELVETICA, 9, iTextSharp.text.Font.BOLD, BaseColor.BLUE)))
             ' The morning header is always written, even when the day has no morning entries.
             cella.Colspan = 60
             tabella.AddCell(cella)
@@ -193,16 +193,16 @@ Partial Public Class frmMain
                         ' Going straight from morning to evening still prints the afternoon
                         ' header, left empty.
                         Case 1
-                            cella = New PdfPCell(New Phrase("INGRESSI POMERIDIANI (12:00 - 18:00)", New iTextSharp.text.Font(iTextSharp.text.Font.FontFamily.HELVETICA, 9, iTextSharp.text.Font.BOLD, BaseColor.BLUE)))
+                            cella = New PdfPCell(New Phrase("INGRESSI POMERIDIANI (12:00 - 18:00)", New iTextSharp.text.Font(iTextSharp.text.Font.HELVETICA, 9, iTextSharp.text.Font.BOLD, BaseColor.BLUE)))
                             cella.Colspan = 60
                             tabella.AddCell(cella)
                             If fasciaNEW = 3 Then
-                                cella = New PdfPCell(New Phrase("INGRESSI SERALI (oltre le 18:00)", New iTextSharp.text.Font(iTextSharp.text.Font.FontFamily.HELVETICA, 9, iTextSharp.text.Font.BOLD, BaseColor.BLUE)))
+                                cella = New PdfPCell(New Phrase("INGRESSI SERALI (oltre le 18:00)", New iTextSharp.text.Font(iTextSharp.text.Font.HELVETICA, 9, iTextSharp.text.Font.BOLD, BaseColor.BLUE)))
                                 cella.Colspan = 60
                                 tabella.AddCell(cella)
                             End If
                         Case Else
-                            cella = New PdfPCell(New Phrase("INGRESSI SERALI (oltre le 18:00)", New iTextSharp.text.Font(iTextSharp.text.Font.FontFamily.HELVETICA, 9, iTextSharp.text.Font.BOLD, BaseColor.BLUE)))
+                            cella = New PdfPCell(New Phrase("INGRESSI SERALI (oltre le 18:00)", New iTextSharp.text.Font(iTextSharp.text.Font.HELVETICA, 9, iTextSharp.text.Font.BOLD, BaseColor.BLUE)))
                             cella.Colspan = 60
                             tabella.AddCell(cella)
                     End Select
@@ -215,24 +215,24 @@ Partial Public Class frmMain
                 ' gets icon 9.
                 Select Case dr.Item("Sesso").ToString.ToLower
                     Case "m"
-                        nome_logo = Image.GetInstance(userAbbIco.Images(10), Imaging.ImageFormat.Png) 'M (2) - NO CERC
+                        nome_logo = Image.GetInstance(ImgBytes(userAbbIco.Images(10), Imaging.ImageFormat.Png)) 'M (2) - NO CERC
                     Case "f"
-                        nome_logo = Image.GetInstance(userAbbIco.Images(11), Imaging.ImageFormat.Png) 'F (2) - NO CERC
+                        nome_logo = Image.GetInstance(ImgBytes(userAbbIco.Images(11), Imaging.ImageFormat.Png)) 'F (2) - NO CERC
                     Case Else
-                        nome_logo = Image.GetInstance(userAbbIco.Images(9), Imaging.ImageFormat.Png) 'U (2) - NO CERC
+                        nome_logo = Image.GetInstance(ImgBytes(userAbbIco.Images(9), Imaging.ImageFormat.Png)) 'U (2) - NO CERC
                 End Select
 
-                cella = New PdfPCell(New Phrase(ingressoSTR, New iTextSharp.text.Font(iTextSharp.text.Font.FontFamily.HELVETICA, 6)))
+                cella = New PdfPCell(New Phrase(ingressoSTR, New iTextSharp.text.Font(iTextSharp.text.Font.HELVETICA, 6)))
                 cella.Colspan = 2
                 tabella.AddCell(cella)
 
-                cella = New PdfPCell(New Phrase(term_id, New iTextSharp.text.Font(iTextSharp.text.Font.FontFamily.HELVETICA, 6)))
+                cella = New PdfPCell(New Phrase(term_id, New iTextSharp.text.Font(iTextSharp.text.Font.HELVETICA, 6)))
                 cella.Colspan = 5
                 tabella.AddCell(cella)
 
                 tabella.AddCell(nome_logo)
 
-                cella = New PdfPCell(New Phrase(userName, New iTextSharp.text.Font(iTextSharp.text.Font.FontFamily.HELVETICA, 6)))
+                cella = New PdfPCell(New Phrase(userName, New iTextSharp.text.Font(iTextSharp.text.Font.HELVETICA, 6)))
                 cella.Colspan = 12
                 tabella.AddCell(cella)
 
@@ -261,7 +261,7 @@ Partial Public Class frmMain
             tabella.SpacingBefore = 15.0F
             tabella.SpacingAfter = 15.0F
 
-            cella = New PdfPCell(New Phrase("INCASSI", New iTextSharp.text.Font(iTextSharp.text.Font.FontFamily.HELVETICA, 9, iTextSharp.text.Font.BOLD, BaseColor.BLUE)))
+            cella = New PdfPCell(New Phrase("INCASSI", New iTextSharp.text.Font(iTextSharp.text.Font.HELVETICA, 9, iTextSharp.text.Font.BOLD, BaseColor.BLUE)))
             cella.Colspan = 20 : tabella.AddCell(cella)
 
             Dim paga$, extra$
@@ -298,11 +298,11 @@ Partial Public Class frmMain
                     ' abandons the whole report.
                     Dim oprDR = opDT.Rows(0)
 
-                    cella = New PdfPCell(New Phrase(dr.Item("NomeUtente").ToString, New iTextSharp.text.Font(iTextSharp.text.Font.FontFamily.HELVETICA, 6)))
+                    cella = New PdfPCell(New Phrase(dr.Item("NomeUtente").ToString, New iTextSharp.text.Font(iTextSharp.text.Font.HELVETICA, 6)))
                     cella.Colspan = 4 : tabella.AddCell(cella)
-                    cella = New PdfPCell(New Phrase(String.Format("{0} {1}", valuta.Selected, scriviDecimali(dr.Item("Importo").ToString)), New iTextSharp.text.Font(iTextSharp.text.Font.FontFamily.HELVETICA, 6)))
+                    cella = New PdfPCell(New Phrase(String.Format("{0} {1}", valuta.Selected, scriviDecimali(dr.Item("Importo").ToString)), New iTextSharp.text.Font(iTextSharp.text.Font.HELVETICA, 6)))
                     cella.Colspan = 1 : tabella.AddCell(cella)
-                    paragrafo_phrase = New Phrase(CStr(dr.Item("Metodo")), New iTextSharp.text.Font(iTextSharp.text.Font.FontFamily.HELVETICA, 6))
+                    paragrafo_phrase = New Phrase(CStr(dr.Item("Metodo")), New iTextSharp.text.Font(iTextSharp.text.Font.HELVETICA, 6))
                     cella = New PdfPCell(paragrafo_phrase)
                     cella.Colspan = 2 : tabella.AddCell(cella)
 
@@ -325,14 +325,14 @@ Partial Public Class frmMain
                     End If
 
 
-                    paragrafo_phrase = New Phrase(paga, New iTextSharp.text.Font(iTextSharp.text.Font.FontFamily.HELVETICA, 6))
+                    paragrafo_phrase = New Phrase(paga, New iTextSharp.text.Font(iTextSharp.text.Font.HELVETICA, 6))
                     cella = New PdfPCell(paragrafo_phrase)
                     cella.Colspan = 6 : tabella.AddCell(cella)
 
                     ' Line breaks in Extra become "; " so the note stays on one line in the cell.
                     extra = dr.Item("Extra").ToString.Replace(vbNewLine, "; ")
 
-                    paragrafo_phrase = New Phrase(extra, New iTextSharp.text.Font(iTextSharp.text.Font.FontFamily.HELVETICA, 6))
+                    paragrafo_phrase = New Phrase(extra, New iTextSharp.text.Font(iTextSharp.text.Font.HELVETICA, 6))
                     cella = New PdfPCell(paragrafo_phrase)
                     cella.Colspan = 7 : tabella.AddCell(cella)
 
@@ -351,7 +351,7 @@ Partial Public Class frmMain
             tabella.SpacingBefore = 15.0F
             tabella.SpacingAfter = 15.0F
 
-            cella = New PdfPCell(New Phrase("SCADENZE ABBONAMENTI", New iTextSharp.text.Font(iTextSharp.text.Font.FontFamily.HELVETICA, 9, iTextSharp.text.Font.BOLD, BaseColor.BLUE)))
+            cella = New PdfPCell(New Phrase("SCADENZE ABBONAMENTI", New iTextSharp.text.Font(iTextSharp.text.Font.HELVETICA, 9, iTextSharp.text.Font.BOLD, BaseColor.BLUE)))
             cella.Colspan = 50
             tabella.AddCell(cella)
 
@@ -373,22 +373,22 @@ Partial Public Class frmMain
 
                     Select Case dr.Item("Sesso").ToString.ToLower
                         Case "m"
-                            nome_logo = Image.GetInstance(userAbbIco.Images(10), Imaging.ImageFormat.Png) 'M (2) - NO CERC
+                            nome_logo = Image.GetInstance(ImgBytes(userAbbIco.Images(10), Imaging.ImageFormat.Png)) 'M (2) - NO CERC
                         Case "f"
-                            nome_logo = Image.GetInstance(userAbbIco.Images(11), Imaging.ImageFormat.Png) 'F (2) - NO CERC
+                            nome_logo = Image.GetInstance(ImgBytes(userAbbIco.Images(11), Imaging.ImageFormat.Png)) 'F (2) - NO CERC
                         Case Else
-                            nome_logo = Image.GetInstance(userAbbIco.Images(9), Imaging.ImageFormat.Png) 'U (2) - NO CERC
+                            nome_logo = Image.GetInstance(ImgBytes(userAbbIco.Images(9), Imaging.ImageFormat.Png)) 'U (2) - NO CERC
                     End Select
 
                     tabella.AddCell(nome_logo)
-                    paragrafo_phrase = New Phrase(dr.Item("NomeUtente").ToString, New iTextSharp.text.Font(iTextSharp.text.Font.FontFamily.HELVETICA, 7))
+                    paragrafo_phrase = New Phrase(dr.Item("NomeUtente").ToString, New iTextSharp.text.Font(iTextSharp.text.Font.HELVETICA, 7))
                     cella = New PdfPCell(paragrafo_phrase)
                     cella.Colspan = 18
                     tabella.AddCell(cella)
 
                     abbDscr = LeggiQueryScalar("SELECT Descrizione FROM Abbonamenti WHERE ID = " & dr.Item("idAbb").ToString, cn)
 
-                    paragrafo_phrase = New Phrase(String.Format("{0} del {1}", abbDscr, Format(CDate(dr.Item("DataInizio").ToString), "dd/MM/yyyy")), New iTextSharp.text.Font(iTextSharp.text.Font.FontFamily.HELVETICA, 7))
+                    paragrafo_phrase = New Phrase(String.Format("{0} del {1}", abbDscr, Format(CDate(dr.Item("DataInizio").ToString), "dd/MM/yyyy")), New iTextSharp.text.Font(iTextSharp.text.Font.HELVETICA, 7))
                     cella = New PdfPCell(paragrafo_phrase)
                     cella.Colspan = 19
                     tabella.AddCell(cella)
@@ -409,7 +409,7 @@ Partial Public Class frmMain
                         scadRes = "Scaduto"
                     End If
 
-                    paragrafo_phrase = New Phrase(scadRes, New iTextSharp.text.Font(iTextSharp.text.Font.FontFamily.HELVETICA, 7))
+                    paragrafo_phrase = New Phrase(scadRes, New iTextSharp.text.Font(iTextSharp.text.Font.HELVETICA, 7))
                     cella = New PdfPCell(paragrafo_phrase)
                     cella.Colspan = 20
                     tabella.AddCell(cella)

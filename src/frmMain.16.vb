@@ -564,7 +564,6 @@ Partial Public Class frmMain
                     Dim pathDest = saveEXPORT.FileName
 
                     ' GENERA FILE DEFAULT EXCEL
-                    OfficeOpenXml.ExcelPackage.LicenseContext = OfficeOpenXml.LicenseContext.Commercial
 
                     ' crea objecte Excel
                     Dim objE As New OfficeOpenXml.ExcelPackage
@@ -611,7 +610,7 @@ Partial Public Class frmMain
                     wks1.Row(1).Style.HorizontalAlignment = OfficeOpenXml.Style.ExcelHorizontalAlignment.Center
 
                     ' salva documento
-                    objE.SaveAs(pathDest)
+                    objE.SaveAs(New IO.FileInfo(pathDest))
 
                     ' dispose EPPlus
                     objE.Dispose()

@@ -116,7 +116,7 @@ Partial Public Class frmMain
                                         Dim code As Integer = 0
                                         ' Readers set not to register accesses still have their
                                         ' records saved, but with Workcode -1.
-                                        If term.RegAccessi = _RegAccessi.no Then code = -1
+                                        If term.RegAccessi = mod_reg_accessi.record_off Then code = -1
 
                                         Dim ret = LeggiQueryScalar(sql_1, cn)
                                         If Not ret Is Nothing AndAlso IsNumeric(ret) Then
@@ -197,7 +197,7 @@ Partial Public Class frmMain
                                     ' parses it.
                                     Dim rData As Date = CDate(Pulisci(System.Text.Encoding.Default.GetString(rec.Time)))
                                     Dim workcode As Integer = rec.WorkType
-                                    If term.RegAccessi = _RegAccessi.no Then workcode = -1
+                                    If term.RegAccessi = mod_reg_accessi.record_off Then workcode = -1
                                     ScriviQuery(String.Format("INSERT INTO tmpAccessi(idUser,DataOra,idTerm,Workcode) VALUES ({0}, @dataOra, {1}, {2})", CStr(rec.PersonID), nTerm.ToString, workcode.ToString), cn, rData)
                                     elg += 1
                                 Next
@@ -231,7 +231,7 @@ Partial Public Class frmMain
                         Dim recs As List(Of tscore.TS_Record) = avcomDev.GetRecords("", False)
                         For Each rec As tscore.TS_Record In recs
                             Dim ts_rec As w_record = w_record.from_ts_record(rec)
-                            If term.RegAccessi = _RegAccessi.no Then ts_rec.Workcode = -1
+                            If term.RegAccessi = mod_reg_accessi.record_off Then ts_rec.Workcode = -1
                             ts_rec.idTerm = term.id
                             If ts_rec.save_tmp(cn) Then
                                 tot += 1

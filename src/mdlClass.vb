@@ -332,6 +332,10 @@ Public Module mdlClass
         Public Sub Load(ByRef cn As SQLiteConnection)
             dt_settings = FillFromDA("SELECT * FROM Settings", cn)
         End Sub
+
+        ' Nothing to write: the forms save each setting with their own UPDATE Settings.
+        Public Sub Save()
+        End Sub
     End Class
 
     Public Class App_Database
@@ -706,6 +710,10 @@ Public Module mdlClass
         Public sync As device_sync
         Public delay As Integer
         Public stato As device_states = device_states.undefined
+        ' Not a Lettori.Stato value (0, 1, 2): the yellow icon's number, so no stored reader matches it.
+        Public Enum ts_stato_terminali As Integer
+            not_yet_pinged = device_state_icon.not_yet_pinged
+        End Enum
 
         Private Sub populate(ByVal dr As DataRow)
             With dr

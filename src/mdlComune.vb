@@ -1458,13 +1458,15 @@ Module mdlComune
     Friend Class clsListviewSorter
         Implements IComparer
 
-        Private m_ColumnNumber As Integer
-        Private m_SortOrder As SortOrder
+        Public Property SortColumn As Integer
+        Public Property Order As SortOrder
+        '-- columns holding dd/MM/yyyy dates, compared as dates (mdlSorting.ListViewColumnSorter)
+        Public Property DateTimeColumns As New List(Of Integer)
 
         '-- initializes a new instance of the clsListViewSorter class
         Public Sub New(ByVal column_number As Integer, ByVal sort_order As SortOrder)
-            m_ColumnNumber = column_number
-            m_SortOrder = sort_order
+            SortColumn = column_number
+            Order = sort_order
         End Sub
 
         '-- this method is inherited from the IComparer interface
@@ -1474,20 +1476,26 @@ Module mdlComune
             Dim item_y As ListViewItem = y
 
             Dim string_x As String
-            If item_x.SubItems.Count <= m_ColumnNumber Then
+            If item_x.SubItems.Count <= SortColumn Then
                 string_x = ""
             Else
-                string_x = item_x.SubItems(m_ColumnNumber).Text
+                string_x = item_x.SubItems(SortColumn).Text
             End If
 
             Dim string_y As String
-            If item_y.SubItems.Count <= m_ColumnNumber Then
+            If item_y.SubItems.Count <= SortColumn Then
                 string_y = ""
             Else
-                string_y = item_y.SubItems(m_ColumnNumber).Text
+                string_y = item_y.SubItems(SortColumn).Text
             End If
 
-            If m_SortOrder = SortOrder.Ascending Then
+            If DateTimeColumns.Contains(SortColumn) Then
+                Dim date_x, date_y As Date
+                Date.TryParse(string_x, New Globalization.CultureInfo("it-IT"), Globalization.DateTimeStyles.None, date_x)
+                Date.TryParse(string_y, New Globalization.CultureInfo("it-IT"), Globalization.DateTimeStyles.None, date_y)
+                Return If(Order = SortOrder.Ascending, date_x.CompareTo(date_y), date_y.CompareTo(date_x))
+            End If
+            If Order = SortOrder.Ascending Then
                 ' Both values must be numeric to compare as numbers, and both must be dates to
                 ' compare as dates. Otherwise the texts are compared as strings. A missing subitem
                 ' counts as "".

@@ -32,7 +32,7 @@ Module mdlPdf
 
             Dim line As New draw.LineSeparator()
             line.LineWidth = 0.5
-            Dim Linea As New iTextSharp.text.Chunk("X", New Font(Font.FontFamily.HELVETICA, 9, Font.BOLD))
+            Dim Linea As New iTextSharp.text.Chunk("X", New Font(Font.HELVETICA, 9, Font.BOLD))
             Dim Pdf As New Document(PageSize.A4, 10, 10, 10, 10)
             ' FileMode.Create overwrites a file that already has this name.
             Dim _wrt As PdfWriter = PdfWriter.GetInstance(Pdf, New FileStream(fName, FileMode.Create))
@@ -58,7 +58,7 @@ Module mdlPdf
             If dt.Rows.Count > 0 Then
                 Dim dr As DataRow = dt.Rows(0)
                 struttura = CInt(dr!ID)
-                phr = New Phrase(CStr(dr!Descrizione), New Font(Font.FontFamily.HELVETICA, 11, Font.BOLD, BaseColor.BLUE))
+                phr = New Phrase(CStr(dr!Descrizione), New Font(Font.HELVETICA, 11, Font.BOLD, BaseColor.BLUE))
                 parag.Add(phr)
 
                 Dim Nome As String = dr!Indirizzo.ToString
@@ -81,7 +81,7 @@ Module mdlPdf
                     Else
                         detail = $"{vbNewLine}{Nome}"
                     End If
-                    phr = New Phrase($"{detail}", New Font(Font.FontFamily.HELVETICA, 8))
+                    phr = New Phrase($"{detail}", New Font(Font.HELVETICA, 8))
                     parag.Add(phr)
                 End If
 
@@ -95,7 +95,7 @@ Module mdlPdf
                     Else
                         detail = $"{vbNewLine}Fax {Fax}"
                     End If
-                    phr = New Phrase($"{detail}", New Font(Font.FontFamily.HELVETICA, 8))
+                    phr = New Phrase($"{detail}", New Font(Font.HELVETICA, 8))
                     parag.Add(phr)
                 End If
 
@@ -109,7 +109,7 @@ Module mdlPdf
                     Else
                         detail = $"{vbNewLine}{Email}"
                     End If
-                    phr = New Phrase($"{detail}", New Font(Font.FontFamily.HELVETICA, 8))
+                    phr = New Phrase($"{detail}", New Font(Font.HELVETICA, 8))
                     parag.Add(phr)
                 End If
 
@@ -121,7 +121,7 @@ Module mdlPdf
             If struttura > 0 AndAlso File.Exists($"{Folder.Img}{struttura}.jpg") Then
                 _img = Image.GetInstance($"{Folder.Img}{struttura}.jpg")
             Else
-                _img = Image.GetInstance(My.Resources.fondo_wellness, Imaging.ImageFormat.Jpeg)
+                _img = Image.GetInstance(ImgBytes(My.Resources.fondo_wellness, Imaging.ImageFormat.Jpeg))
             End If
 
             ' ScaleToFit keeps the aspect ratio inside 260×80 points, so a 520×100 image becomes
@@ -141,7 +141,7 @@ Module mdlPdf
 
             Pdf.Add(line)
 
-            parag = New Paragraph($"Ricevuta di Pagamento n.{pagamento.ricevuta(cn)} del {Format(pagamento.DataPag, "dd/MM/yyyy")}", New Font(Font.FontFamily.HELVETICA, 10, Font.BOLD, BaseColor.BLUE))
+            parag = New Paragraph($"Ricevuta di Pagamento n.{pagamento.ricevuta(cn)} del {Format(pagamento.DataPag, "dd/MM/yyyy")}", New Font(Font.HELVETICA, 10, Font.BOLD, BaseColor.BLUE))
             parag.SpacingAfter = 7
             Pdf.Add(parag)
 
@@ -176,11 +176,11 @@ Module mdlPdf
                 If pagamento.oggetto.tipo = cosa_paga.abbonamento Or pagamento.oggetto.tipo = cosa_paga.iscrizione Then
                     Dim dt2 As DataTable = mdlSQL.FillFromDA(strCMD, cn, pagamento.oggetto.id)
                     Dim dr2 As DataRow = dt2.Rows(0)
-                    phr = New Phrase("Iscritto:", New Font(Font.FontFamily.HELVETICA, 8))
+                    phr = New Phrase("Iscritto:", New Font(Font.HELVETICA, 8))
                     cll = New PdfPCell(phr)
                     cll.Border = 0
                     tb.AddCell(cll)
-                    phr = New Phrase(CStr(dr!NomeUtente), New Font(Font.FontFamily.HELVETICA, 8, Font.BOLD))
+                    phr = New Phrase(CStr(dr!NomeUtente), New Font(Font.HELVETICA, 8, Font.BOLD))
                     cll = New PdfPCell(phr)
                     cll.Border = 0
                     cll.Colspan = 4
@@ -198,11 +198,11 @@ Module mdlPdf
                         If uProv.Length > 0 Then uAddress &= $" ({uProv})"
                     End If
                     If uAddress.Length > 0 Then
-                        phr = New Phrase("Indirizzo", New Font(Font.FontFamily.HELVETICA, 8))
+                        phr = New Phrase("Indirizzo", New Font(Font.HELVETICA, 8))
                         cll = New PdfPCell(phr)
                         cll.Border = 0
                         tb.AddCell(cll)
-                        phr = New Phrase($"{uAddress}", New Font(Font.FontFamily.HELVETICA, 8, Font.BOLD))
+                        phr = New Phrase($"{uAddress}", New Font(Font.HELVETICA, 8, Font.BOLD))
                         cll = New PdfPCell(phr)
                         cll.Border = 0
                         cll.Colspan = 4
@@ -215,11 +215,11 @@ Module mdlPdf
                         ' skipped.
                         Dim uNata As Date = CDate(dr!Nascita)
                         If uNata.Year > 1900 Then
-                            phr = New Phrase("Nato il:", New Font(Font.FontFamily.HELVETICA, 8))
+                            phr = New Phrase("Nato il:", New Font(Font.HELVETICA, 8))
                             cll = New PdfPCell(phr)
                             cll.Border = 0
                             tb.AddCell(cll)
-                            phr = New Phrase($"{uNata.ToString("dd/MM/yyyy")}", New Font(Font.FontFamily.HELVETICA, 8, Font.BOLD))
+                            phr = New Phrase($"{uNata.ToString("dd/MM/yyyy")}", New Font(Font.HELVETICA, 8, Font.BOLD))
                             cll = New PdfPCell(phr)
                             cll.Border = 0
                             cll.Colspan = 4
@@ -229,18 +229,18 @@ Module mdlPdf
                     End Try
                     Dim uCF As String = dr!CodFiscale.ToString
                     If uCF.Length Then
-                        phr = New Phrase("Codice Fiscale:", New Font(Font.FontFamily.HELVETICA, 8))
+                        phr = New Phrase("Codice Fiscale:", New Font(Font.HELVETICA, 8))
                         cll = New PdfPCell(phr)
                         cll.Border = 0
                         tb.AddCell(cll)
-                        phr = New Phrase($"{uCF}", New Font(Font.FontFamily.HELVETICA, 8, Font.BOLD))
+                        phr = New Phrase($"{uCF}", New Font(Font.HELVETICA, 8, Font.BOLD))
                         cll = New PdfPCell(phr)
                         cll.Border = 0
                         cll.Colspan = 4
                         tb.AddCell(cll)
                     End If
 
-                    phr = New Phrase("Causale pagamento:", New Font(Font.FontFamily.HELVETICA, 8))
+                    phr = New Phrase("Causale pagamento:", New Font(Font.HELVETICA, 8))
                     cll = New PdfPCell(phr)
                     cll.Border = 0
                     tb.AddCell(cll)
@@ -252,28 +252,28 @@ Module mdlPdf
                     If pagamento.oggetto.tipo = cosa_paga.iscrizione Then
                         detail = $"Iscrizione dal {Format(dr2!DataInizio, "dd/MM/yyyy")} al {Format(dr2!DataFine, "dd/MM/yyyy")}"
                     End If
-                    phr = New Phrase($"{detail}", New Font(Font.FontFamily.HELVETICA, 8, Font.BOLD))
+                    phr = New Phrase($"{detail}", New Font(Font.HELVETICA, 8, Font.BOLD))
                     cll = New PdfPCell(phr)
                     cll.Border = 0
                     cll.Colspan = 4
                     tb.AddCell(cll)
 
-                    phr = New Phrase("Tipo di pagamento:", New Font(Font.FontFamily.HELVETICA, 8))
+                    phr = New Phrase("Tipo di pagamento:", New Font(Font.HELVETICA, 8))
                     cll = New PdfPCell(phr)
                     cll.Border = 0
                     tb.AddCell(cll)
-                    phr = New Phrase($"{pagamento.Metodo}", New Font(Font.FontFamily.HELVETICA, 8, Font.BOLD))
+                    phr = New Phrase($"{pagamento.Metodo}", New Font(Font.HELVETICA, 8, Font.BOLD))
                     cll = New PdfPCell(phr)
                     cll.Border = 0
                     cll.Colspan = 4
                     tb.AddCell(cll)
 
-                    phr = New Phrase("Importo pagato:", New Font(Font.FontFamily.HELVETICA, 10))
+                    phr = New Phrase("Importo pagato:", New Font(Font.HELVETICA, 10))
                     cll = New PdfPCell(phr)
                     cll.PaddingTop = 10
                     cll.Border = 0
                     tb.AddCell(cll)
-                    phr = New Phrase($"{valuta.Selected} {scriviDecimali(pagamento.Importo.ToString)}", New Font(Font.FontFamily.HELVETICA, 10, Font.BOLD))
+                    phr = New Phrase($"{valuta.Selected} {scriviDecimali(pagamento.Importo.ToString)}", New Font(Font.HELVETICA, 10, Font.BOLD))
                     cll = New PdfPCell(phr)
                     cll.PaddingTop = 10
                     cll.Border = 0
@@ -316,7 +316,7 @@ Module mdlPdf
 
             Dim line As New draw.LineSeparator()
             line.LineWidth = 0.5
-            Dim Linea As New iTextSharp.text.Chunk("X", New Font(Font.FontFamily.HELVETICA, 9, Font.BOLD))
+            Dim Linea As New iTextSharp.text.Chunk("X", New Font(Font.HELVETICA, 9, Font.BOLD))
             Dim Pdf As New Document(PageSize.A4, 10, 10, 10, 10)
             Dim _wrt As PdfWriter = PdfWriter.GetInstance(Pdf, New FileStream(fName, FileMode.Create))
             Pdf.Open()
@@ -340,7 +340,7 @@ Module mdlPdf
             If dt.Rows.Count > 0 Then
                 dr = dt.Rows(0)
                 struttura = CInt(dr!ID)
-                phr = New Phrase(CStr(dr!Descrizione), New Font(Font.FontFamily.HELVETICA, 11, Font.BOLD, BaseColor.BLUE))
+                phr = New Phrase(CStr(dr!Descrizione), New Font(Font.HELVETICA, 11, Font.BOLD, BaseColor.BLUE))
                 parag.Add(phr)
 
                 Dim Nome As String = dr!Indirizzo.ToString
@@ -356,7 +356,7 @@ Module mdlPdf
                     Else
                         detail = $"{vbNewLine}{Nome}"
                     End If
-                    phr = New Phrase($"{detail}", New Font(Font.FontFamily.HELVETICA, 8))
+                    phr = New Phrase($"{detail}", New Font(Font.HELVETICA, 8))
                     parag.Add(phr)
                 End If
 
@@ -370,7 +370,7 @@ Module mdlPdf
                     Else
                         detail = $"{vbNewLine}Fax {Fax}"
                     End If
-                    phr = New Phrase($"{detail}", New Font(Font.FontFamily.HELVETICA, 8))
+                    phr = New Phrase($"{detail}", New Font(Font.HELVETICA, 8))
                     parag.Add(phr)
                 End If
 
@@ -384,7 +384,7 @@ Module mdlPdf
                     Else
                         detail = $"{vbNewLine}{Email}"
                     End If
-                    phr = New Phrase($"{detail}", New Font(Font.FontFamily.HELVETICA, 8))
+                    phr = New Phrase($"{detail}", New Font(Font.HELVETICA, 8))
                     parag.Add(phr)
                 End If
 
@@ -396,7 +396,7 @@ Module mdlPdf
             If struttura > 0 AndAlso File.Exists($"{Folder.Img}{struttura}.jpg") Then
                 _img = Image.GetInstance($"{Folder.Img}{struttura}.jpg")
             Else
-                _img = Image.GetInstance(My.Resources.fondo_wellness, Imaging.ImageFormat.Jpeg)
+                _img = Image.GetInstance(ImgBytes(My.Resources.fondo_wellness, Imaging.ImageFormat.Jpeg))
             End If
 
             _img.ScaleToFit(260, 80)
@@ -418,7 +418,7 @@ Module mdlPdf
             tb.SpacingAfter = 15
 
             Pdf.Add(line)
-            parag = New Paragraph($"Iscritto n. {idUtente} - Riepilogo informazioni", New Font(Font.FontFamily.HELVETICA, 10, Font.BOLD, BaseColor.BLUE))
+            parag = New Paragraph($"Iscritto n. {idUtente} - Riepilogo informazioni", New Font(Font.HELVETICA, 10, Font.BOLD, BaseColor.BLUE))
             parag.Alignment = PdfPCell.ALIGN_LEFT
             parag.SpacingAfter = 7
             Pdf.Add(parag)
@@ -465,12 +465,12 @@ Module mdlPdf
                     txAn &= $"{el.Value}{NL}"
                 End If
             Next
-            phr = New Phrase($"{LabAn}", New Font(Font.FontFamily.HELVETICA, 8, Font.BOLD))
+            phr = New Phrase($"{LabAn}", New Font(Font.HELVETICA, 8, Font.BOLD))
             cll = New PdfPCell(phr)
             cll.Border = 0
             tb.AddCell(cll)
 
-            phr = New Phrase($"{txAn}", New Font(Font.FontFamily.HELVETICA, 8))
+            phr = New Phrase($"{txAn}", New Font(Font.HELVETICA, 8))
             cll = New PdfPCell(phr)
             cll.Border = 0
             tb.AddCell(cll)
@@ -495,12 +495,12 @@ Module mdlPdf
                     txAn &= $"{el.Value}{NL}"
                 End If
             Next
-            phr = New Phrase($"{LabAn}", New Font(Font.FontFamily.HELVETICA, 8, Font.BOLD))
+            phr = New Phrase($"{LabAn}", New Font(Font.HELVETICA, 8, Font.BOLD))
             cll = New PdfPCell(phr)
             cll.Border = 0
             tb.AddCell(cll)
 
-            phr = New Phrase($"{txAn}", New Font(Font.FontFamily.HELVETICA, 8))
+            phr = New Phrase($"{txAn}", New Font(Font.HELVETICA, 8))
             cll = New PdfPCell(phr)
             cll.Border = 0
             tb.AddCell(cll)
@@ -508,7 +508,7 @@ Module mdlPdf
 
             If stampaIscrizione Then
                 Pdf.Add(line)
-                parag = New Paragraph($"Iscrizione", New Font(Font.FontFamily.HELVETICA, 10, Font.BOLD, BaseColor.BLUE))
+                parag = New Paragraph($"Iscrizione", New Font(Font.HELVETICA, 10, Font.BOLD, BaseColor.BLUE))
                 parag.Alignment = PdfPCell.ALIGN_LEFT
                 parag.SpacingAfter = 7
                 Pdf.Add(parag)
@@ -540,11 +540,11 @@ Module mdlPdf
                     txIscr &= $"Non iscritto{NL}"
                 End If
                 LabIscr &= $"Stato: {NL}"
-                phr = New Phrase($"{LabIscr}", New Font(Font.FontFamily.HELVETICA, 8, Font.BOLD))
+                phr = New Phrase($"{LabIscr}", New Font(Font.HELVETICA, 8, Font.BOLD))
                 cll = New PdfPCell(phr)
                 cll.Border = 0
                 tb.AddCell(cll)
-                phr = New Phrase($"{txIscr}", New Font(Font.FontFamily.HELVETICA, 8))
+                phr = New Phrase($"{txIscr}", New Font(Font.HELVETICA, 8))
                 cll = New PdfPCell(phr)
                 cll.Border = 0
                 tb.AddCell(cll)
@@ -560,7 +560,7 @@ Module mdlPdf
 
             If stampaCertificato Then
                 Pdf.Add(line)
-                parag = New Paragraph($"Certificato Medico", New Font(Font.FontFamily.HELVETICA, 10, Font.BOLD, BaseColor.BLUE))
+                parag = New Paragraph($"Certificato Medico", New Font(Font.HELVETICA, 10, Font.BOLD, BaseColor.BLUE))
                 parag.Alignment = PdfPCell.ALIGN_LEFT
                 parag.SpacingAfter = 7
                 Pdf.Add(parag)
@@ -591,11 +591,11 @@ Module mdlPdf
                     txCert &= $"Non presentato"
                 End If
                 LabCert &= $"Stato: {NL}"
-                phr = New Phrase($"{LabCert}", New Font(Font.FontFamily.HELVETICA, 8, Font.BOLD))
+                phr = New Phrase($"{LabCert}", New Font(Font.HELVETICA, 8, Font.BOLD))
                 cll = New PdfPCell(phr)
                 cll.Border = 0
                 tb.AddCell(cll)
-                phr = New Phrase($"{txCert}", New Font(Font.FontFamily.HELVETICA, 8))
+                phr = New Phrase($"{txCert}", New Font(Font.HELVETICA, 8))
                 cll = New PdfPCell(phr)
                 cll.Border = 0
                 tb.AddCell(cll)
@@ -615,7 +615,7 @@ Module mdlPdf
                             WHERE Abbonamenti.ID = Link_UserAbb.idAbb AND Utenti.ID = Link_UserAbb.idUser AND Link_UserAbb.idUser = @idUser AND Link_UserAbb.Stato = 1", cn, idUtente)
                 If dt.Rows.Count > 0 Then
                     Pdf.Add(line)
-                    parag = New Paragraph($"Riepilogo Abbonamenti Validi", New Font(Font.FontFamily.HELVETICA, 10, Font.BOLD, BaseColor.BLUE))
+                    parag = New Paragraph($"Riepilogo Abbonamenti Validi", New Font(Font.HELVETICA, 10, Font.BOLD, BaseColor.BLUE))
                     parag.Alignment = PdfPCell.ALIGN_LEFT
                     parag.SpacingAfter = 7
                     Pdf.Add(parag)
@@ -636,11 +636,11 @@ Module mdlPdf
                         Dim dataFin = Date.Parse(_dr!DataFine)
                         LabAn = $"Descrizione:{NL}Inizio validità: {NL}Fine validità: {NL}"
                         txAn = $"{_dr!Descrizione}{NL}{dataIn.ToString("dd-MM-yyy")}{NL}{dataFin.ToString("dd-MM-yyy")}"
-                        phr = New Phrase($"{LabAn}", New Font(Font.FontFamily.HELVETICA, 8, Font.BOLD))
+                        phr = New Phrase($"{LabAn}", New Font(Font.HELVETICA, 8, Font.BOLD))
                         cll = New PdfPCell(phr)
                         cll.Border = 0
                         tbLocal.AddCell(cll)
-                        phr = New Phrase($"{txAn}", New Font(Font.FontFamily.HELVETICA, 8))
+                        phr = New Phrase($"{txAn}", New Font(Font.HELVETICA, 8))
                         cll = New PdfPCell(phr)
                         cll.Border = 0
                         tbLocal.AddCell(cll)
@@ -665,7 +665,7 @@ Module mdlPdf
                                 cont += 1
                                 ' The icon is taken from listaIco using the discipline's Ico
                                 ' value.
-                                Dim _img2 = Image.GetInstance(listaIco.Images.Item(dr1!Ico), Imaging.ImageFormat.Png)
+                                Dim _img2 = Image.GetInstance(ImgBytes(listaIco.Images.Item(dr1!Ico), Imaging.ImageFormat.Png))
                                 _img2.ScaleToFit(16, 16)
                                 cll = New PdfPCell(_img2)
                                 cll.Border = 0
@@ -674,7 +674,7 @@ Module mdlPdf
                                 cll.PaddingBottom = 2
                                 tbLocal.AddCell(cll)
 
-                                phr = New Phrase(CStr(dr1!Descrizione), New Font(Font.FontFamily.HELVETICA, 9, Font.BOLD))
+                                phr = New Phrase(CStr(dr1!Descrizione), New Font(Font.HELVETICA, 9, Font.BOLD))
                                 cll = New PdfPCell(phr)
                                 cll.Border = 0
                                 cll.Colspan = 4
@@ -708,7 +708,7 @@ Module mdlPdf
                         parag.Add(tb)
                         Pdf.Add(parag)
                         ' A light gray rule separates one subscription from the next.
-                        Pdf.Add(New iTextSharp.text.pdf.draw.LineSeparator(1.0F, 100.0F, BaseColor.LIGHT_GRAY, Element.ALIGN_CENTER, 0))
+                        Pdf.Add(New iTextSharp.text.pdf.draw.LineSeparator(1.0F, 100.0F, BaseColor.LightGray, Element.ALIGN_CENTER, 0))
                     Next
                 End If
             End If
@@ -723,6 +723,12 @@ Module mdlPdf
             If DEBUG Then MessageBox.Show(ex.Message, $"Pdf_anagrafica, (idUtente={idUtente})", MessageBoxButtons.OK, MessageBoxIcon.Error)
             Return False
         End Try
+    End Function
+
+    Friend Function ImgBytes(img As System.Drawing.Image, fmt As Imaging.ImageFormat) As Byte()
+        Dim ms As New MemoryStream
+        img.Save(ms, fmt)
+        Return ms.ToArray()
     End Function
 
 End Module

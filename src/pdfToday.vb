@@ -42,7 +42,7 @@ Public Class pdfToday
 
                 idStruttura = CInt(rd.Item("ID"))
 
-                ph = New Phrase(CStr(rd("Descrizione")), New Font(Font.FontFamily.HELVETICA, 11, Font.BOLD, BaseColor.BLUE))
+                ph = New Phrase(CStr(rd("Descrizione")), New Font(Font.HELVETICA, 11, Font.BOLD, BaseColor.BLUE))
                 struttura.Add(ph)
 
                 Dim ind As String = rd("Indirizzo").ToString
@@ -67,7 +67,7 @@ Public Class pdfToday
                         riga = vbCrLf & ind
                     End If
 
-                    ph = New Phrase(riga, New Font(Font.FontFamily.HELVETICA, 8))
+                    ph = New Phrase(riga, New Font(Font.HELVETICA, 8))
                     struttura.Add(ph)
                 End If
 
@@ -86,7 +86,7 @@ Public Class pdfToday
                         riga = vbCrLf & "Fax " & fax
                     End If
 
-                    ph = New Phrase(riga, New Font(Font.FontFamily.HELVETICA, 8))
+                    ph = New Phrase(riga, New Font(Font.HELVETICA, 8))
                     struttura.Add(ph)
 
                 End If
@@ -104,7 +104,7 @@ Public Class pdfToday
                         riga = vbCrLf & mail
                     End If
 
-                    ph = New Phrase(riga, New Font(Font.FontFamily.HELVETICA, 8))
+                    ph = New Phrase(riga, New Font(Font.HELVETICA, 8))
                     struttura.Add(ph)
                 End If
 
@@ -117,7 +117,7 @@ Public Class pdfToday
             If idStruttura > 0 AndAlso File.Exists(String.Format("{0}{1}.jpg", Folder.Img, idStruttura)) Then
                 img = Image.GetInstance(String.Format("{0}{1}.jpg", Folder.Img, idStruttura))
             Else
-                img = Image.GetInstance(My.Resources.fondo_wellness, ImageFormat.Jpeg)
+                img = Image.GetInstance(ImgBytes(My.Resources.fondo_wellness, ImageFormat.Jpeg))
             End If
 
             ' Fits the logo inside a 260 x 80 point box, keeping its aspect ratio.
