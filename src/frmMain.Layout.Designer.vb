@@ -1,5 +1,5 @@
-' Layout of frmMain: the designer part that creates every control declared in
-' frmMain.Designer.vb, frmMain.2-6.Designer.vb and frmMain.vb (written by helper "layout").
+' Designer part of frmMain: creates and places every control declared in frmMain.Designer.vb,
+' frmMain.2-6.Designer.vb and frmMain.vb. Their events are wired by the Handles clauses.
 Partial Class frmMain
     Inherits System.Windows.Forms.Form
 
@@ -265,10 +265,8 @@ Partial Class frmMain
         Me.bu_usb_net_set = New Button()
         Me.lM3MinSec = New Label()
         Me.nMinSec = New NumericUpDown()
-        Me.TermDel = New Button()
         Me.groupTerm_Disc = New GroupBox()
         Me.PictureBox4 = New PictureBox()
-        Me.Term_LinkDisc = New Button()
         Me.groupLettoreSel = New GroupBox()
         Me.pictLettore = New PictureBox()
         Me.pictlanneVex = New PictureBox()
@@ -284,6 +282,8 @@ Partial Class frmMain
         Me.TermSync = New Button()
         Me.TermLock = New Button()
         Me.BackupFP = New Button()
+        Me.Term_LinkDisc = New Button()
+        Me.TermDel = New Button()
         Me.lTermLock = New Label()
         Me.nLock = New NumericUpDown()
         Me.tabStrumenti = New TabPage()
@@ -539,8 +539,8 @@ Partial Class frmMain
         'Cb_mostra_archiviati
         Me.Cb_mostra_archiviati.Location = New Point(178, 11)
         Me.Cb_mostra_archiviati.Name = "Cb_mostra_archiviati"
+        Me.Cb_mostra_archiviati.Size = New System.Drawing.Size(147, 20)
         Me.Cb_mostra_archiviati.Text = "Mostra archiviati"
-        Me.Cb_mostra_archiviati.AutoSize = True
         'listAbbonamenti
         Me.listAbbonamenti.Location = New Point(6, 40)
         Me.listAbbonamenti.Anchor = CType(AnchorStyles.Top Or AnchorStyles.Left Or AnchorStyles.Bottom, AnchorStyles)
@@ -660,18 +660,18 @@ Partial Class frmMain
         'radioAbb_attivo
         Me.radioAbb_attivo.Location = New Point(10, 26)
         Me.radioAbb_attivo.Name = "radioAbb_attivo"
+        Me.radioAbb_attivo.Size = New System.Drawing.Size(70, 20)
         Me.radioAbb_attivo.Text = "Attivo"
-        Me.radioAbb_attivo.AutoSize = True
         'radioAbb_inattivo
         Me.radioAbb_inattivo.Location = New Point(95, 26)
         Me.radioAbb_inattivo.Name = "radioAbb_inattivo"
+        Me.radioAbb_inattivo.Size = New System.Drawing.Size(84, 20)
         Me.radioAbb_inattivo.Text = "Bloccato"
-        Me.radioAbb_inattivo.AutoSize = True
         'Cb_Abb_archiviato
         Me.Cb_Abb_archiviato.Location = New Point(485, 62)
         Me.Cb_Abb_archiviato.Name = "Cb_Abb_archiviato"
+        Me.Cb_Abb_archiviato.Size = New System.Drawing.Size(98, 20)
         Me.Cb_Abb_archiviato.Text = "Archiviato"
-        Me.Cb_Abb_archiviato.AutoSize = True
         'AbbIscritti
         Me.AbbIscritti.Location = New Point(640, 56)
         Me.AbbIscritti.Name = "AbbIscritti"
@@ -797,13 +797,13 @@ Partial Class frmMain
         'rb_abb_giorni_illimitati
         Me.rb_abb_giorni_illimitati.Location = New Point(10, 22)
         Me.rb_abb_giorni_illimitati.Name = "rb_abb_giorni_illimitati"
+        Me.rb_abb_giorni_illimitati.Size = New System.Drawing.Size(98, 20)
         Me.rb_abb_giorni_illimitati.Text = "Illimitati"
-        Me.rb_abb_giorni_illimitati.AutoSize = True
         'rb_abb_giorni_val
         Me.rb_abb_giorni_val.Location = New Point(10, 50)
         Me.rb_abb_giorni_val.Name = "rb_abb_giorni_val"
+        Me.rb_abb_giorni_val.Size = New System.Drawing.Size(77, 20)
         Me.rb_abb_giorni_val.Text = "Massimo"
-        Me.rb_abb_giorni_val.AutoSize = True
         'nud_abb_giorni
         Me.nud_abb_giorni.Location = New Point(100, 50)
         Me.nud_abb_giorni.Name = "nud_abb_giorni"
@@ -827,13 +827,13 @@ Partial Class frmMain
         'rb_abb_ingressi_illimitati
         Me.rb_abb_ingressi_illimitati.Location = New Point(10, 22)
         Me.rb_abb_ingressi_illimitati.Name = "rb_abb_ingressi_illimitati"
+        Me.rb_abb_ingressi_illimitati.Size = New System.Drawing.Size(98, 20)
         Me.rb_abb_ingressi_illimitati.Text = "Illimitati"
-        Me.rb_abb_ingressi_illimitati.AutoSize = True
         'rb_abb_ingressi_val
         Me.rb_abb_ingressi_val.Location = New Point(10, 50)
         Me.rb_abb_ingressi_val.Name = "rb_abb_ingressi_val"
+        Me.rb_abb_ingressi_val.Size = New System.Drawing.Size(77, 20)
         Me.rb_abb_ingressi_val.Text = "Massimo"
-        Me.rb_abb_ingressi_val.AutoSize = True
         'nud_abb_ingressi
         Me.nud_abb_ingressi.Location = New Point(100, 50)
         Me.nud_abb_ingressi.Name = "nud_abb_ingressi"
@@ -852,18 +852,18 @@ Partial Class frmMain
         'ckAbbMat
         Me.ckAbbMat.Location = New Point(10, 22)
         Me.ckAbbMat.Name = "ckAbbMat"
+        Me.ckAbbMat.Size = New System.Drawing.Size(77, 20)
         Me.ckAbbMat.Text = "Mattino"
-        Me.ckAbbMat.AutoSize = True
         'ckAbbPom
         Me.ckAbbPom.Location = New Point(10, 46)
         Me.ckAbbPom.Name = "ckAbbPom"
+        Me.ckAbbPom.Size = New System.Drawing.Size(98, 20)
         Me.ckAbbPom.Text = "Pomeriggio"
-        Me.ckAbbPom.AutoSize = True
         'ckAbbSera
         Me.ckAbbSera.Location = New Point(10, 70)
         Me.ckAbbSera.Name = "ckAbbSera"
+        Me.ckAbbSera.Size = New System.Drawing.Size(56, 20)
         Me.ckAbbSera.Text = "Sera"
-        Me.ckAbbSera.AutoSize = True
         'tabDiscipline
         Me.tabDiscipline.Location = New Point(4, 40)
         Me.tabDiscipline.Controls.Add(Me.DiscNuovo)
@@ -995,6 +995,7 @@ Partial Class frmMain
         Me.tabUtenti.Size = New System.Drawing.Size(1232, 816)
         Me.tabUtenti.Text = "Iscritti"
         Me.tabUtenti.ToolTipText = "Iscritti"
+        Me.tabUtenti.Padding = New System.Windows.Forms.Padding(302, 40, 6, 6)
         'NewUser
         Me.NewUser.Location = New Point(6, 6)
         Me.NewUser.Name = "NewUser"
@@ -1131,8 +1132,7 @@ Partial Class frmMain
         Me.UserBlocca.Text = "Blocca!"
         Me.UserBlocca.Visible = False
         'pUtente
-        Me.pUtente.Location = New Point(302, 40)
-        Me.pUtente.Anchor = CType(AnchorStyles.Top Or AnchorStyles.Left Or AnchorStyles.Right Or AnchorStyles.Bottom, AnchorStyles)
+        Me.pUtente.Dock = DockStyle.Fill
         Me.pUtente.Controls.Add(Me.lab_pUtente)
         Me.pUtente.Controls.Add(Me.tabUser_all)
         Me.pUtente.Controls.Add(Me.pictCapture)
@@ -1151,11 +1151,11 @@ Partial Class frmMain
         'lab_pUtente
         Me.lab_pUtente.Location = New Point(6, 4)
         Me.lab_pUtente.Name = "lab_pUtente"
-        Me.lab_pUtente.Size = New System.Drawing.Size(700, 22)
+        Me.lab_pUtente.Size = New System.Drawing.Size(900, 22)
         Me.lab_pUtente.Text = ""
         Me.lab_pUtente.Font = New System.Drawing.Font("Microsoft Sans Serif", 11.0!, System.Drawing.FontStyle.Bold)
         'tabUser_all
-        Me.tabUser_all.Location = New Point(6, 30)
+        Me.tabUser_all.Location = New Point(210, 30)
         Me.tabUser_all.Controls.Add(Me.tabUser_main)
         Me.tabUser_all.Controls.Add(Me.tabUser_info)
         Me.tabUser_all.Controls.Add(Me.tabUser_contatto)
@@ -1274,7 +1274,8 @@ Partial Class frmMain
         Me.dUserNascita.Location = New Point(6, 64)
         Me.dUserNascita.Name = "dUserNascita"
         Me.dUserNascita.Size = New System.Drawing.Size(110, 20)
-        Me.dUserNascita.Format = DateTimePickerFormat.Short
+        Me.dUserNascita.Format = DateTimePickerFormat.Custom
+        Me.dUserNascita.CustomFormat = "dd/MM/yyyy"
         'labUserComune
         Me.labUserComune.Location = New Point(128, 48)
         Me.labUserComune.Name = "labUserComune"
@@ -1449,44 +1450,38 @@ Partial Class frmMain
         Me.info_biometric.Text = "Informativa sull'acquisizione dei dati biometrici"
         Me.info_biometric.AutoSize = True
         'pictCapture
-        Me.pictCapture.Location = New Point(716, 30)
-        Me.pictCapture.Anchor = CType(AnchorStyles.Top Or AnchorStyles.Right, AnchorStyles)
+        Me.pictCapture.Location = New Point(6, 30)
         Me.pictCapture.Name = "pictCapture"
         Me.pictCapture.Size = New System.Drawing.Size(196, 150)
         Me.pictCapture.BorderStyle = BorderStyle.FixedSingle
         Me.pictCapture.SizeMode = PictureBoxSizeMode.Zoom
         'UserFotoWebCam
-        Me.UserFotoWebCam.Location = New Point(716, 184)
-        Me.UserFotoWebCam.Anchor = CType(AnchorStyles.Top Or AnchorStyles.Right, AnchorStyles)
+        Me.UserFotoWebCam.Location = New Point(6, 184)
         Me.UserFotoWebCam.Name = "UserFotoWebCam"
         Me.UserFotoWebCam.Size = New System.Drawing.Size(96, 26)
         Me.UserFotoWebCam.Text = "Webcam..."
         'UserFotoFile
-        Me.UserFotoFile.Location = New Point(816, 184)
-        Me.UserFotoFile.Anchor = CType(AnchorStyles.Top Or AnchorStyles.Right, AnchorStyles)
+        Me.UserFotoFile.Location = New Point(106, 184)
         Me.UserFotoFile.Name = "UserFotoFile"
         Me.UserFotoFile.Size = New System.Drawing.Size(96, 26)
         Me.UserFotoFile.Text = "Da file..."
         'DelUser
-        Me.DelUser.Location = New Point(716, 216)
-        Me.DelUser.Anchor = CType(AnchorStyles.Top Or AnchorStyles.Right, AnchorStyles)
+        Me.DelUser.Location = New Point(6, 216)
         Me.DelUser.Name = "DelUser"
         Me.DelUser.Size = New System.Drawing.Size(196, 26)
         Me.DelUser.Text = "Elimina iscritto"
         'UserNote
-        Me.UserNote.Location = New Point(716, 246)
-        Me.UserNote.Anchor = CType(AnchorStyles.Top Or AnchorStyles.Right, AnchorStyles)
+        Me.UserNote.Location = New Point(6, 246)
         Me.UserNote.Name = "UserNote"
         Me.UserNote.Size = New System.Drawing.Size(196, 26)
         Me.UserNote.Text = "Note"
         'UserAccessi
-        Me.UserAccessi.Location = New Point(716, 276)
-        Me.UserAccessi.Anchor = CType(AnchorStyles.Top Or AnchorStyles.Right, AnchorStyles)
+        Me.UserAccessi.Location = New Point(6, 276)
         Me.UserAccessi.Name = "UserAccessi"
         Me.UserAccessi.Size = New System.Drawing.Size(196, 26)
         Me.UserAccessi.Text = "Accessi"
         'pIscrizione
-        Me.pIscrizione.Location = New Point(6, 224)
+        Me.pIscrizione.Location = New Point(210, 224)
         Me.pIscrizione.Controls.Add(Me.lab_pIscrizione)
         Me.pIscrizione.Controls.Add(Me.pictIscrizione)
         Me.pIscrizione.Controls.Add(Me.labUser_Iscr)
@@ -1516,7 +1511,7 @@ Partial Class frmMain
         Me.UserIscrizioni.Size = New System.Drawing.Size(140, 28)
         Me.UserIscrizioni.Text = "Iscrizioni..."
         'pCertificato
-        Me.pCertificato.Location = New Point(242, 224)
+        Me.pCertificato.Location = New Point(446, 224)
         Me.pCertificato.Controls.Add(Me.lab_pCertificato)
         Me.pCertificato.Controls.Add(Me.pictDottore)
         Me.pCertificato.Controls.Add(Me.labUtente_certificato)
@@ -1589,7 +1584,7 @@ Partial Class frmMain
         Me.UserCertAllega.Size = New System.Drawing.Size(120, 26)
         Me.UserCertAllega.Text = "Allega scansione"
         'pAllegati
-        Me.pAllegati.Location = New Point(548, 224)
+        Me.pAllegati.Location = New Point(752, 224)
         Me.pAllegati.Controls.Add(Me.lab_pAllegati)
         Me.pAllegati.Controls.Add(Me.labAllegati)
         Me.pAllegati.Controls.Add(Me.labUtente_FileAllegati)
@@ -1792,13 +1787,11 @@ Partial Class frmMain
         Me.groupLettore.Controls.Add(Me.bu_usb_net_set)
         Me.groupLettore.Controls.Add(Me.lM3MinSec)
         Me.groupLettore.Controls.Add(Me.nMinSec)
-        Me.groupLettore.Controls.Add(Me.TermDel)
         Me.groupLettore.Controls.Add(Me.groupTerm_Disc)
         Me.groupLettore.Controls.Add(Me.PictureBox4)
-        Me.groupLettore.Controls.Add(Me.Term_LinkDisc)
         Me.groupLettore.Controls.Add(Me.groupLettoreSel)
         Me.groupLettore.Name = "groupLettore"
-        Me.groupLettore.Size = New System.Drawing.Size(910, 560)
+        Me.groupLettore.Size = New System.Drawing.Size(910, 470)
         Me.groupLettore.Text = "Lettore"
         Me.groupLettore.Visible = False
         'labNome
@@ -1903,25 +1896,15 @@ Partial Class frmMain
         Me.nMinSec.Size = New System.Drawing.Size(60, 20)
         Me.nMinSec.Maximum = 999
         Me.nMinSec.Visible = False
-        'TermDel
-        Me.TermDel.Location = New Point(15, 245)
-        Me.TermDel.Name = "TermDel"
-        Me.TermDel.Size = New System.Drawing.Size(160, 28)
-        Me.TermDel.Text = "Elimina lettore"
         'groupTerm_Disc
-        Me.groupTerm_Disc.Location = New Point(15, 285)
+        Me.groupTerm_Disc.Location = New Point(15, 245)
         Me.groupTerm_Disc.Name = "groupTerm_Disc"
         Me.groupTerm_Disc.Size = New System.Drawing.Size(305, 200)
         Me.groupTerm_Disc.Text = "Discipline abbinate"
         'PictureBox4
-        Me.PictureBox4.Location = New Point(330, 285)
+        Me.PictureBox4.Location = New Point(330, 245)
         Me.PictureBox4.Name = "PictureBox4"
         Me.PictureBox4.Size = New System.Drawing.Size(32, 32)
-        'Term_LinkDisc
-        Me.Term_LinkDisc.Location = New Point(15, 492)
-        Me.Term_LinkDisc.Name = "Term_LinkDisc"
-        Me.Term_LinkDisc.Size = New System.Drawing.Size(200, 28)
-        Me.Term_LinkDisc.Text = "Abbina discipline..."
         'groupLettoreSel
         Me.groupLettoreSel.Location = New Point(440, 20)
         Me.groupLettoreSel.Controls.Add(Me.pictLettore)
@@ -1938,10 +1921,12 @@ Partial Class frmMain
         Me.groupLettoreSel.Controls.Add(Me.TermSync)
         Me.groupLettoreSel.Controls.Add(Me.TermLock)
         Me.groupLettoreSel.Controls.Add(Me.BackupFP)
+        Me.groupLettoreSel.Controls.Add(Me.Term_LinkDisc)
+        Me.groupLettoreSel.Controls.Add(Me.TermDel)
         Me.groupLettoreSel.Controls.Add(Me.lTermLock)
         Me.groupLettoreSel.Controls.Add(Me.nLock)
         Me.groupLettoreSel.Name = "groupLettoreSel"
-        Me.groupLettoreSel.Size = New System.Drawing.Size(455, 300)
+        Me.groupLettoreSel.Size = New System.Drawing.Size(455, 320)
         Me.groupLettoreSel.Text = "Stato del lettore"
         Me.groupLettoreSel.Visible = False
         'pictLettore
@@ -2016,6 +2001,16 @@ Partial Class frmMain
         Me.BackupFP.Size = New System.Drawing.Size(265, 28)
         Me.BackupFP.Text = "Backup impronte"
         Me.BackupFP.Visible = False
+        'Term_LinkDisc
+        Me.Term_LinkDisc.Location = New Point(10, 248)
+        Me.Term_LinkDisc.Name = "Term_LinkDisc"
+        Me.Term_LinkDisc.Size = New System.Drawing.Size(150, 28)
+        Me.Term_LinkDisc.Text = "Abbina discipline..."
+        'TermDel
+        Me.TermDel.Location = New Point(10, 282)
+        Me.TermDel.Name = "TermDel"
+        Me.TermDel.Size = New System.Drawing.Size(150, 28)
+        Me.TermDel.Text = "Elimina lettore"
         'lTermLock
         Me.lTermLock.Location = New Point(175, 252)
         Me.lTermLock.Name = "lTermLock"
@@ -2095,7 +2090,8 @@ Partial Class frmMain
         Me.dToday.Location = New Point(10, 28)
         Me.dToday.Name = "dToday"
         Me.dToday.Size = New System.Drawing.Size(120, 20)
-        Me.dToday.Format = DateTimePickerFormat.Short
+        Me.dToday.Format = DateTimePickerFormat.Custom
+        Me.dToday.CustomFormat = "dd/MM/yyyy"
         'Stat_Giorno
         Me.Stat_Giorno.Location = New Point(140, 24)
         Me.Stat_Giorno.Name = "Stat_Giorno"
@@ -2312,7 +2308,6 @@ Partial Class frmMain
         Me.Button9.Name = "Button9"
         Me.Button9.Size = New System.Drawing.Size(250, 26)
         Me.Button9.Text = "Button9"
-        'tipMain
         'contexMenu_Lettori
         Me.contexMenu_Lettori.Items.AddRange(New ToolStripItem() {Me.mApri})
         Me.contexMenu_Lettori.Name = "contexMenu_Lettori"
@@ -2325,7 +2320,6 @@ Partial Class frmMain
         'bgSyncUtenti
         Me.bgSyncUtenti.WorkerReportsProgress = True
         Me.bgSyncUtenti.WorkerSupportsCancellation = True
-        'saveEXPORT
         Me.tabWellness.Controls.Add(Me.tabPrincipale)
         Me.tabWellness.Controls.Add(Me.tabAbbonamenti)
         Me.tabWellness.Controls.Add(Me.tabDiscipline)
@@ -2339,7 +2333,6 @@ Partial Class frmMain
         Me.MinimumSize = New System.Drawing.Size(1100, 760)
         Me.Controls.Add(Me.tabWellness)
         Me.Name = "frmMain"
-        Me.StartPosition = System.Windows.Forms.FormStartPosition.CenterScreen
         Me.Text = "lanneVex Wellness"
         Me.ResumeLayout(False)
         Me.PerformLayout()

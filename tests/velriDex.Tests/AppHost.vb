@@ -6,6 +6,7 @@ Imports System.Threading
 Public Module AppHost
     Public ReadOnly Root As String = Path.Combine(Path.GetTempPath(), "velridex-tests-" & Process.GetCurrentProcess().Id)
     Public MainForm As frmMain
+    Private shown As Boolean
     Public ReadOnly Messages As New List(Of String)
     ' Answers for the next message boxes: "Yes", "No", "Ok", "Cancel", "Retry"...; empty → Ok, else No/Cancel.
     Public ReadOnly Answers As New Queue(Of String)
@@ -29,10 +30,10 @@ Public Module AppHost
             t.IsBackground = True
             t.Start()
             Dim limit = Now.AddMinutes(3)
-            Do Until MainForm IsNot Nothing OrElse Now > limit
+            Do Until shown OrElse Now > limit
                 Thread.Sleep(200)
             Loop
-            If MainForm Is Nothing Then Throw New TimeoutException("frmMain did not show: " & String.Join(" | ", Messages))
+            If Not shown Then Throw New TimeoutException("frmMain did not show: " & String.Join(" | ", Messages))
             Thread.Sleep(1500)
         End SyncLock
     End Sub
@@ -60,6 +61,7 @@ Public Module AppHost
             ElseIf TypeOf f Is frmMain Then
                 MainForm = CType(f, frmMain)
                 seen.Add(f)
+                AddHandler f.Shown, Sub() shown = True
             ElseIf TypeOf f Is frmInit Then
                 seen.Add(f)
                 CType(f.Controls.Find("DemoStart", True)(0), Button).PerformClick()
