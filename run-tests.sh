@@ -7,8 +7,8 @@ export MONO_IOMAP=all
 log=$(mktemp)
 xvfb-run -a -s "-screen 0 1280x1024x24" dotnet test tests/velriDex.Tests/velriDex.Tests.vbproj --logger "console;verbosity=normal" 2>&1 | tee "$log"
 rc=${PIPESTATUS[0]}
-line=$(grep -E "^(Passed|Failed)!" "$log" | tail -1)
-passed=$(echo "$line" | sed -nE 's/.*Passed: *([0-9]+).*/\1/p')
-failed=$(echo "$line" | sed -nE 's/.*Failed: *([0-9]+).*/\1/p')
+line=$(grep -E "^Total tests: *[0-9]+" "$log" | tail -1)
+passed=$(grep -E "^ +Passed: *[0-9]+$" "$log" | tail -1 | grep -oE "[0-9]+")
+failed=$(grep -E "^ +Failed: *[0-9]+$" "$log" | tail -1 | grep -oE "[0-9]+")
 echo "${passed:-0} passed, ${failed:-0} failed"
 [ "$rc" -eq 0 ] && [ -n "$line" ] && [ "${failed:-0}" -eq 0 ]

@@ -275,7 +275,7 @@ Public Class frmPopUp
                     ' &H90000 is AW_HIDE combined with AW_BLEND, a 250 ms fade-out.
                     AnimateWindow(Me.Handle, 250, &H90000)
 
-                    Me.Visible = False
+                    Me.Invoke(Sub() Me.Visible = False)
                     delayClose = 0
                 End If
             Catch ex As Exception

@@ -30,7 +30,7 @@ Public Module AppHost
             t.IsBackground = True
             t.Start()
             Dim limit = Now.AddMinutes(3)
-            Do Until shown OrElse Now > limit
+            Do Until shown OrElse Now > limit OrElse (MainForm IsNot Nothing AndAlso GetType(frmMain).GetField("thCheckAll", BindingFlags.Instance Or BindingFlags.NonPublic Or BindingFlags.Public).GetValue(MainForm) IsNot Nothing)
                 Thread.Sleep(200)
             Loop
             If Not shown Then Throw New TimeoutException("frmMain did not show: " & String.Join(" | ", Messages))
