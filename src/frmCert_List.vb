@@ -84,7 +84,7 @@ Public Class frmCert_List
                         user.cert.Remove(aCert)
                         ' This reads the selected row, so it must run before popolaListCert clears
                         ' the list.
-                        ScriviLog(String.Format("Cancellato certificato n.{0} '{1}' per iscritto {2}", aCert.id, listCert.SelectedItems(0).SubItems(1).Text, user.NameAndId), cn)
+                        ScriviLog(String.Format("Cancellato certificato n.{0} '{1}' per iscritto {2}", aCert.id, listCert.SelectedItems(0).SubItems(0).Text, user.NameAndId), cn)
                         popolaListCert(user, 0)
                         frmMain.forzaRefresh_Cert = True
                         If APP.Settings.BloccoCert Then frmMain.forzaRefresh_Utenti = True

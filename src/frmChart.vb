@@ -165,7 +165,7 @@ Public Class frmChart
 
             ' A subscription counts as active only if it covers the whole day, from day start to
             ' day end.
-            Dim qSel As String = "SELECT idAbb, MaxIngressi FROM Link_UserAbb WHERE Stato < 2 AND DataInizio <= @dDa AND DataFine >= @dA"
+            Dim qSel As String = "SELECT ID, MaxIngressi FROM Link_UserAbb WHERE Stato < 2 AND DataInizio <= @dDa AND DataFine >= @dA"
             Dim dt As DataTable = FillFromDA(qSel, cn, dDa.Value.AddDays(i).Date, dDa.Value.AddDays(i).Date.AddHours(23).AddMinutes(59).AddSeconds(59))
 
             For Each dr As DataRow In dt.Rows

@@ -25,7 +25,7 @@ Public Class frmInit
             End If
             If RegPath.GetValue("dl") IsNot Nothing And RegPath.GetValue("ds") IsNot Nothing Then
                 DS = cryptNum(RegPath.GetValue("ds").ToString())
-                DSdata = DS.Substring(6, 2) & "/" & DS.Substring(4, 2) & "/" & DS.Substring(0, 4)
+                DSdata = Date.Parse(DS.Substring(6, 2) & "/" & DS.Substring(4, 2) & "/" & DS.Substring(0, 4), Globalization.CultureInfo.GetCultureInfo("it-IT"))
                 DL = cryptNum(RegPath.GetValue("dl"))
                 If DS.Length = 8 Then
                     If DL = 0 Then

@@ -120,9 +120,9 @@ Partial Public Class frmMain
                     q &= "Address = '" & Pulisci(indirizzo) & "',"
                     q &= "Port = " & porta.ToString & ","
                     q &= "Mode = " & CInt(connection).ToString
-                    ' Delay is written only for type value 1, so other types keep their stored
-                    ' Delay.
-                    If cTermTipo.SelectedItem.value = 1 Then
+                    ' Delay is written only for the M3 (type 10), the one type that shows it, so
+                    ' other types keep their stored Delay.
+                    If cTermTipo.SelectedItem.value = 10 Then
                         q &= ", Delay = " & Convert.ToInt32(nMinSec.Value).ToString
                     End If
                     q &= " WHERE ID = " & SEL_Term_ID.ToString

@@ -419,10 +419,10 @@ Partial Public Class frmMain
                     Directory.CreateDirectory(Folder.Iscritti + user.id.ToString + "\Allegati\")
                 End If
 
-                ' The header comes from sub-item 1 of the first selected row in listUtenti, so an
+                ' The header comes from sub-item 2 (the name) of the first selected row in listUtenti, so an
                 ' existing user can only be loaded while a row there is selected. With none
                 ' selected, the index throws and the panel is hidden.
-                lab_pUtente.Text = listUtenti.SelectedItems(0).SubItems(1).Text.ToUpper
+                lab_pUtente.Text = listUtenti.SelectedItems(0).SubItems(2).Text.ToUpper
                 txUserCognome.Text = user.cognome.ToString
                 txUserNome.Text = user.nome.ToString
                 dUserNascita.Value = user.nascita
@@ -488,7 +488,7 @@ Partial Public Class frmMain
                     ' of the panel still loads. A Bitmap built from a file keeps that file locked
                     ' while the image is in use, so foto.bmp cannot be overwritten while it is
                     ' shown.
-                    Dim pic As String = Folder.Iscritti + user.id.ToString + "\Pic\foto.bmp"
+                    Dim pic As String = (Folder.Iscritti + user.id.ToString + "\Pic\foto.bmp").Replace("\", IO.Path.DirectorySeparatorChar)
                     If File.Exists(pic) Then pictCapture.Image = New Bitmap(pic)
 
                 Catch ex As Exception

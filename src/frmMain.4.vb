@@ -609,8 +609,8 @@ Partial Public Class frmMain
     End Sub
 
     Private Sub user_allegatiAdd_Click(sender As Object, e As EventArgs) Handles user_allegatiAdd.Click
-        ' Requires a selected row; SubItems(1) supplies the title prefix.
-        Allegati_add(listUtenti.SelectedItems(0).SubItems(1).Text.ToUpper & " - Allega File")
+        ' Requires a selected row; SubItems(2), the name, supplies the title prefix.
+        Allegati_add(listUtenti.SelectedItems(0).SubItems(2).Text.ToUpper & " - Allega File")
     End Sub
 
     Private Sub user_allegatiShow_Click(sender As Object, e As EventArgs) Handles user_allegatiShow.Click
@@ -622,7 +622,7 @@ Partial Public Class frmMain
     End Sub
 
     Private Sub UserCertAllega_Click(sender As Object, e As EventArgs) Handles UserCertAllega.Click
-        Allegati_add(listUtenti.SelectedItems(0).SubItems(1).Text.ToUpper & " - Allega Certificazione")
+        Allegati_add(listUtenti.SelectedItems(0).SubItems(2).Text.ToUpper & " - Allega Certificazione")
     End Sub
 
     Private Sub UserCertAdd_Click(sender As Object, e As EventArgs) Handles UserCertAdd.Click
@@ -688,7 +688,7 @@ Partial Public Class frmMain
                     pictCapture.Image.Dispose()
                 End If
 
-                Dim SavePath = Folder.Iscritti & SEL_Utente.id & "\Pic\foto.bmp"
+                Dim SavePath = (Folder.Iscritti & SEL_Utente.id & "\Pic\foto.bmp").Replace("\", Path.DirectorySeparatorChar)
 
                 If SalvaFoto(immagine, SEL_Utente.id) Then
                     pictCapture.Image = New Bitmap(SavePath)
@@ -710,8 +710,8 @@ Partial Public Class frmMain
         ' Folder.Iscritti is joined without a separator, so it has to end with one; member 42
         ' gives Folder.Iscritti + "42\Pic\foto.bmp". The Pic folder is not created here, and if it
         ' is missing the error is shown and False is returned.
-        Dim SavePath = Folder.Iscritti & nUtente & "\Pic\foto.bmp"
-        Dim dirPic = Folder.Iscritti & nUtente & "\Pic\"
+        Dim SavePath = (Folder.Iscritti & nUtente & "\Pic\foto.bmp").Replace("\", Path.DirectorySeparatorChar)
+        Dim dirPic = (Folder.Iscritti & nUtente & "\Pic\").Replace("\", Path.DirectorySeparatorChar)
 
         Try
 

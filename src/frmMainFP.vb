@@ -125,9 +125,9 @@ Partial Public Class frmMain
         Using cn = NewCN()
             Dim q As String = $"UPDATE UtentiFP SET nData{s.Tag.ToString()} = NULL, sData{s.Tag.ToString()} = NULL WHERE idUser = {SEL_Utente.id.ToString()}"
             If ScriviQuery(q, cn) Then
-                ' Each active reader (Stato 1) of Tipo 2 to 5 has its own Rdr{ID}_term table. The
-                ' user's row in each one is marked with Card = 'x'.
-                Dim dt As DataTable = FillFromDA("SELECT ID FROM Lettori WHERE Stato = 1 AND (Tipo >= 2 AND Tipo <= 5)", cn)
+                ' Each active fingerprint reader (Stato 1, Tipo 6, 7, 9, 16: the old 2 to 5 before the
+                ' revision-66 remap) has its own Rdr{ID}_term table. The user's row is marked Card = 'x'.
+                Dim dt As DataTable = FillFromDA("SELECT ID FROM Lettori WHERE Stato = 1 AND Tipo IN (6, 7, 9, 16)", cn)
                 For Each r As DataRow In dt.Rows
                     q = $"UPDATE Rdr{r(0).ToString()}_term SET Card = 'x' WHERE idUser = {SEL_Utente.id.ToString()}"
                     ScriviQuery(q, cn)

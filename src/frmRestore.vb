@@ -55,7 +55,7 @@ Public Class frmRestore
             If fiRestore.Extension.Contains("mdb") = True Then
                 resRewrite = MDB_DoesTableExist("LogsScadenze", "Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & fiRestore.FullName)
             ElseIf fiRestore.Extension.Contains("sqlite") Then
-                resRewrite = DoesTableExist("LogsScadenze", mdlComune.APP.Database.GetConnectionString(mdlClass.App_Database.dbmode.file))
+                resRewrite = DoesTableExist("LogsScadenze", mdlComune.APP.Database.GetConnectionString(fiRestore.FullName))
             End If
         Catch ex As Exception
             ' Any failure while checking, such as an unreadable or locked file, is treated as

@@ -328,7 +328,7 @@ Public Class frmSettings
                 ' "1E90FF".
                 If Regex.IsMatch(txColor.Text, "\A\b[0-9a-fA-F]+\b\Z") Then
                     lColorErr.Visible = False
-                    pColor.BackColor = System.Drawing.ColorTranslator.FromHtml("#" & txColor.Text)
+                    pColor.BackColor = Color.FromArgb(System.Drawing.ColorTranslator.FromHtml("#" & txColor.Text).ToArgb())
                 Else
                     lColorErr.Visible = True
                     lColorErr.Text = "colore inserito non valido!"

@@ -31,7 +31,7 @@ Public Class frmWebcam
         ' foto.bmp is held open by the photo shown in frmMain, and SalvaFoto has to move it.
         If frmMain.pictCapture.Image IsNot Nothing Then frmMain.pictCapture.Image.Dispose()
         If frmMain.SalvaFoto(immagine, n_utente) Then
-            frmMain.pictCapture.Image = New Bitmap(Folder.Iscritti & n_utente & "\Pic\foto.bmp")
+            frmMain.pictCapture.Image = New Bitmap((Folder.Iscritti & n_utente & "\Pic\foto.bmp").Replace("\", IO.Path.DirectorySeparatorChar))
             Me.DialogResult = Windows.Forms.DialogResult.OK
         Else
             tmrPreview.Start()

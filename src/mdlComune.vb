@@ -1318,7 +1318,7 @@ Module mdlComune
         'draw directly onto the Bitmap
         control.DrawToBitmap(bmp, control.DisplayRectangle)
 
-        bmp.Save(file, Imaging.ImageFormat.Jpeg)
+        bmp.Save(file.Replace("\", IO.Path.DirectorySeparatorChar), Imaging.ImageFormat.Jpeg)
     End Sub
 
     Friend Sub clearFile(ByVal [extension] As String, ByVal startString As String, ByVal tmpFolder As String)

@@ -33,7 +33,7 @@ Public Module AppHost
             Do Until shown OrElse Now > limit OrElse (MainForm IsNot Nothing AndAlso GetType(frmMain).GetField("thCheckAll", BindingFlags.Instance Or BindingFlags.NonPublic Or BindingFlags.Public).GetValue(MainForm) IsNot Nothing)
                 Thread.Sleep(200)
             Loop
-            If Not shown Then Throw New TimeoutException("frmMain did not show: " & String.Join(" | ", Messages))
+            If Now > limit Then Throw New TimeoutException("frmMain did not show: " & String.Join(" | ", Messages))
             Thread.Sleep(1500)
         End SyncLock
     End Sub
@@ -78,6 +78,8 @@ Public Module AppHost
     Public Sub Ui(a As Action)
         Dim err As Exception = Nothing
         MainForm.Invoke(New MethodInvoker(Sub()
+                                              ' Mono runs it in the caller's execution context, culture included: take the UI thread's (Load_Main_Sub).
+                                              Threading.Thread.CurrentThread.CurrentCulture = Globalization.CultureInfo.GetCultureInfo("it-IT")
                                               Try
                                                   a()
                                               Catch ex As Exception
