@@ -39,6 +39,8 @@ Module AV_DLL
             End If
             If (nFP = 2 Or nFP = 3) Then
                 'richiesta FP indice
+                ' A row the thumb has just inserted takes the index too.
+                If idBio = 0 AndAlso res > 0 Then idBio = CInt(LeggiQueryScalar($"SELECT MAX(ID) FROM UtentiFP WHERE idUser = {idUser}"))
                 Dim bioInfoFromAV As New bioInfo_Wellness()
                 bioInfoFromAV.idBio = idBio
                 bioInfoFromAV.idUser = idUser

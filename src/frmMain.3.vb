@@ -41,6 +41,7 @@ Partial Public Class frmMain
             numDurata.Value = 1
             rb_abb_giorni_illimitati.Checked = True
             nud_abb_giorni.Value = 10
+            rb_abb_ingressi_illimitati.Checked = True
             ckAbbMat.Checked = True
             ckAbbPom.Checked = True
             ckAbbSera.Checked = True

@@ -771,8 +771,8 @@ Partial Public Class frmMain
             For Each folder As String In dirs
 
                 Try
-                    ' la parte di path dopo l'ultimo \ contiene l'ID dell'iscritto
-                    Dim userId = folder.Substring(folder.LastIndexOf("\") + 1)
+                    ' la parte di path dopo l'ultimo separatore contiene l'ID dell'iscritto
+                    Dim userId = folder.Substring(folder.LastIndexOf(Path.DirectorySeparatorChar) + 1)
 
                     ' A name that is not an Integer, such as "abc" or a number past Integer range,
                     ' makes Parse throw, and the catch deletes the folder.

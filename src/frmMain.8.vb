@@ -157,8 +157,9 @@ Partial Public Class frmMain
                                 forzaBackupFP_Term = 0
                                 Dim cumulo As Integer = 0
                                 ' The outer join keeps users with no fingerprint row; for them
-                                ' FPslot stays 0.
-                                Dim SQRfp As SQLiteDataReader = New SQLiteCommand("SELECT Utenti.ID AS UID, UtentiFP.ID AS FPID FROM Utenti LEFT OUTER JOIN UtentiFP ON Utenti.ID = UtentiFP.idUser WHERE Stato <> 2 ORDER BY Utenti.ID", cn).ExecuteReader
+                                ' FPslot stays 0. The rows are read in full first: an open reader
+                                ' would lock the database against the saves below.
+                                Dim SQRfp As DataTableReader = FillFromDA("SELECT Utenti.ID AS UID, UtentiFP.ID AS FPID FROM Utenti LEFT OUTER JOIN UtentiFP ON Utenti.ID = UtentiFP.idUser WHERE Stato <> 2 ORDER BY Utenti.ID", cn).CreateDataReader
                                 While SQRfp.Read()
                                     Dim FPuser As Integer = SQRfp.GetValue(0)
                                     Dim FPslot As Integer = 0

@@ -87,7 +87,7 @@ Public Class frmPagList
                 ' The text includes the id so that the cOgg.Text match below is unambiguous.
                 Dim newAbbStr As String = String.Format("Iscrizione n.{0}: dal {1} al {2}", i.id, Format(i.DataInizio, "dd/MM/yyyy"), Format(i.Datafine, "dd/MM/yyyy"))
 
-                If ogg IsNot Nothing AndAlso ogg.tipo = cosa_paga.iscrizione And i.id = ogg.id Then sel = newAbbStr
+                If ogg IsNot Nothing AndAlso ogg.tipo = cosa_paga.iscrizione AndAlso i.id = ogg.id Then sel = newAbbStr
 
                 cOgg.Items.Add(newAbbStr)
                 listOgg.Add(i)
@@ -99,7 +99,7 @@ Public Class frmPagList
 
                 Dim newAbbStr As String = String.Format("Abbonamento n.{0}: {1} del {2}", a.id, a.DescAndId, Format(a.DataInizio, "dd/MM/yyyy"))
 
-                If ogg IsNot Nothing AndAlso ogg.tipo = cosa_paga.abbonamento And a.id = ogg.id Then sel = newAbbStr
+                If ogg IsNot Nothing AndAlso ogg.tipo = cosa_paga.abbonamento AndAlso a.id = ogg.id Then sel = newAbbStr
 
                 cOgg.Items.Add(newAbbStr)
                 listOgg.Add(a)
@@ -171,6 +171,7 @@ Public Class frmPagList
                 pag.oggetto.idUser = dr("idUser")
                 pag.num = dr.Item("num").ToString
                 pag.Metodo = dr("Metodo")
+                pag.Extra = dr("Extra").ToString
                 pag.DataPag = dr("DataPag")
                 pag.Importo = dr("Importo")
                 ' This state sets ImageIndex below, and the buttons are enabled from that index.

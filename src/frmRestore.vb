@@ -25,7 +25,7 @@ Public Class frmRestore
     Private Sub listDB_SelectedIndexChanged(sender As Object, e As EventArgs) Handles listDB.SelectedIndexChanged
         If Me.listDB.SelectedItems.Count = 1 Then
             Try
-                Dim fiDatabase As New FileInfo(mdlComune.APP.Database.dumpPath & Me.listDB.SelectedItems.Item(0).ToString)
+                Dim fiDatabase As New FileInfo(Path.Combine(mdlComune.APP.Database.dumpPath, Me.listDB.SelectedItems.Item(0).ToString))
                 Me.labCreatoIl.Text = Format(fiDatabase.CreationTime, "dd/MM/yyyy HH:mm")
                 ' Integer division truncates, and "N" adds separators and two decimals, e.g.
                 ' 1,536,000 bytes gives 1500, shown as "1,500.00 KB" in an English culture.

@@ -66,18 +66,21 @@ Public Class AccessesTests
     End Sub
 
     ' Opens a dialog through a handler; fill acts on it once it shows and must close it.
-    Private Shared Sub Dialog(target As Object, handler As String, formType As String, fill As Action(Of Form))
-        Dim err As Exception = Nothing
+    ' Opens a form with open(); fill acts on it once it shows, and closes it if left open.
+    Private Shared Sub Dialog(formType As String, open As Action, fill As Action(Of Form))
+        Dim err As Exception = Nothing, shown As Boolean
         OnForm(formType) = Sub(f)
+                               shown = True
                                Try
                                    fill(f)
                                Catch ex As Exception
                                    err = ex
                                End Try
-                               If f.Visible Then f.Close()
+                               If f.Visible AndAlso f.DialogResult = DialogResult.None Then f.Close()
                            End Sub
-        Ui(Sub() Click(target, handler))
+        open()
         If err IsNot Nothing Then Throw New Exception("in " & formType & ": " & err.Message, err)
+        Assert.True(shown, formType & " did not open")
     End Sub
 
     Private Shared Sub Pick(c As ComboBox, value As Integer)
@@ -91,12 +94,279 @@ Public Class AccessesTests
         Return GetType(frmMain).GetMethod(name, BindingFlags.Instance Or BindingFlags.NonPublic, Nothing, Type.EmptyTypes, Nothing).Invoke(MainForm, Nothing)
     End Function
 
+    Private Shared Function Ids(l As ListView) As List(Of String)
+        Return l.Items.Cast(Of ListViewItem).Select(Function(i) i.Name).ToList
+    End Function
+
+    Private Shared Function Stato(table As String, id As Integer) As Integer
+        Return CInt(Scalar("SELECT Stato FROM " & table & " WHERE ID = @p0", id))
+    End Function
+
+    Private Shared Function Logged(text As String) As Boolean
+        Return CLng(Scalar("SELECT COUNT(*) FROM LogsOp WHERE Log = @p0", text)) > 0
+    End Function
+
     <Fact>
-    Public Sub D1_PopUpTestButtonShowsSampleAndHidesAfterItsTime()
-        Dim shown As Boolean
-        Ui(Sub() frmPopUp1.durataMax = 1)
-        Ui(Sub() Click(MainForm, "PopUp_Test_Click"))
-        Until(Function() Ui(Function() frmPopUp1.Visible AndAlso Ctl(Of Label)(frmPopUp1, "lNome").Text = "COGNOME NOME"), "pop-up not shown", 5)
+    Public Sub X1_ManualAccessIsRecordedAndASecondOneTheSameDayAsksFirst()
+        Dim u = NewUser("Manuali")
+        Dim a = NewAbb(u, "X1 Open")
+        Dim enabledEarly As Boolean = True
+        TakeMessages()
+        Dialog("frmNuovoAccesso", Sub() Ui(Sub() Click(MainForm, "RegAccesso_Click")),
+               Sub(f)
+                   Dim n = CType(f, frmNuovoAccesso)
+                   Pick(n.cUtenti, u)
+                   enabledEarly = n.Salva.Enabled
+                   Pick(n.cAbbonamenti, a)
+                   Click(n, "Salva_Click")
+               End Sub)
+        Dim count = Function() CLng(Scalar("SELECT COUNT(*) FROM Accessi WHERE idUser = @p0 AND idAbb = @p1 AND idTerm = 0 AND Stato = 1", u, a))
+        Assert.False(enabledEarly)
+        Assert.Equal(1L, count())
+        Dialog("frmNuovoAccesso", Sub() Ui(Sub() Click(MainForm, "RegAccesso_Click")),
+               Sub(f)
+                   Dim n = CType(f, frmNuovoAccesso)
+                   Pick(n.cUtenti, u)
+                   Pick(n.cAbbonamenti, a)
+                   Answers.Enqueue("No")
+                   Click(n, "Salva_Click")
+                   Assert.Equal(1L, count())
+                   Answers.Enqueue("Yes")
+                   Click(n, "Salva_Click")
+               End Sub)
+        Assert.Equal(2L, count())
+        Dim msgs = TakeMessages()
+        Assert.Contains("Sono già presenti degli accessi per l'utente, abbonamento e giorno selezionato.", msgs)
+        Assert.Equal(2, msgs.Split({"Accesso memorizzato correttamente!"}, StringSplitOptions.None).Length - 1)
+        Assert.True(CLng(Scalar("SELECT COUNT(*) FROM LogsOp WHERE Log LIKE @p0", $"Accesso registrato per iscritto n.{u} su abbonamento n.{a}:%")) = 2)
+    End Sub
+
+    <Fact>
+    Public Sub X2_HistoryBrowsesByPeriodMovesAnAccessToAnotherSubscriptionAndDeletesOne()
+        Dim u = NewUser("Storici")
+        Dim a1 = NewAbb(u, "X2 Primo", stato:=3)
+        Dim a2 = NewAbb(u, "X2 Secondo")
+        Dim mattina = Acc(u, a1, Today.AddHours(9))
+        Dim sera = Acc(u, a1, Today.AddHours(19))
+        Dim vecchio = Acc(u, a1, Today.AddDays(-200).AddHours(9))
+        Dialog("frmAccessi", Sub() Ui(Sub() Click(MainForm, "ListAccessi_Click")),
+               Sub(f)
+                   Dim h = CType(f, frmAccessi)
+                   Pick(h.cUtenti, u)
+                   Assert.Equal({CStr(sera), CStr(mattina)}, Ids(h.listAccessi))
+                   h.cPeriodo.SelectedIndex = 6
+                   Assert.Equal(3, h.listAccessi.Items.Count)
+                   h.rData.Checked = True
+                   h.dDal.Value = Today.AddDays(-210)
+                   h.dAl.Value = Today.AddDays(-190)
+                   Assert.Equal({CStr(vecchio)}, Ids(h.listAccessi))
+                   h.rPeriodo.Checked = True
+                   h.cPeriodo.SelectedIndex = 0
+                   h.listAccessi.Items(CStr(mattina)).Selected = True
+                   Dialog("frmNuovoAccesso", Sub() Click(h, "ModificaToolStripMenuItem_Click"),
+                          Sub(g)
+                              Dim n = CType(g, frmNuovoAccesso)
+                              Assert.False(n.cUtenti.Enabled)
+                              Pick(n.cAbbonamenti, a2)
+                              Answers.Enqueue("Yes")
+                              Click(n, "Salva_Click")
+                          End Sub)
+                   Scalar("UPDATE Link_UserAbb SET Stato = 3 WHERE ID = @p0", a1)
+                   h.listAccessi.Items(CStr(sera)).Selected = True
+                   Answers.Enqueue("Yes")
+                   Click(h, "EliminaToolStripMenuItem_Click")
+                   Assert.Equal({CStr(mattina)}, Ids(h.listAccessi))
+               End Sub)
+        Assert.Equal(a2, CInt(Scalar("SELECT idAbb FROM Accessi WHERE ID = @p0", mattina)))
+        Assert.Equal(2, Stato("Accessi", sera))
+        Assert.Equal(1, Stato("Accessi", vecchio))
+        Assert.Equal(1, Stato("Link_UserAbb", a1))
+        Assert.Equal(1, Stato("Link_UserAbb", a2))
+        Assert.True(Logged($"Accesso modificato: iscritto n.{u}, abb.originale: {a1}, abb.applicato: {a2}, data/ora: {Today:dd/MM/yyyy} 09:00"))
+    End Sub
+
+    <Fact>
+    Public Sub X3_MultiSubscriptionAccessesAreReviewedMarkedHandledAndReassigned()
+        Dim u = NewUser("Multipli")
+        Dim a1 = NewAbb(u, "X3 Primo")
+        Dim a2 = NewAbb(u, "X3 Secondo")
+        Dim oggi = Acc(u, a1, Today.AddHours(10))
+        Dim ieri = Acc(u, a1, Today.AddDays(-1).AddHours(10))
+        For Each id In {oggi, ieri}
+            Ins("INSERT INTO Accessi_multiAbb(idLog) VALUES(@p0)", id)
+        Next
+        Dialog("frmAccessi_MultiAbb", Sub() Ui(Sub() Click(MainForm, "strAccessi_Show_Click")),
+               Sub(f)
+                   Dim m = CType(f, frmAccessi_MultiAbb)
+                   Assert.DoesNotContain(CStr(ieri), Ids(m.lwAccessi))
+                   Dim it = m.lwAccessi.Items(CStr(oggi))
+                   Assert.Equal({"10:00", "Multipli Mario", "X3 Primo", "Non Gestito"}, it.SubItems.Cast(Of ListViewItem.ListViewSubItem).Select(Function(s) s.Text))
+                   it.Selected = True
+                   Assert.True(m.Edit.Visible)
+                   Click(m, "Ok_Click")
+                   Assert.Equal("Gestito", m.lwAccessi.Items(CStr(oggi)).SubItems(3).Text)
+                   Click(m, "giornoMeno_Click")
+                   m.lwAccessi.Items(CStr(ieri)).Selected = True
+                   Dialog("frmNuovoAccesso", Sub() Click(m, "Edit_Click"),
+                          Sub(g)
+                              Pick(CType(g, frmNuovoAccesso).cAbbonamenti, a2)
+                              Answers.Enqueue("Yes")
+                              Click(g, "Salva_Click")
+                          End Sub)
+                   Assert.Equal("X3 Secondo", m.lwAccessi.Items(CStr(ieri)).SubItems(2).Text)
+               End Sub)
+        Assert.Equal(1L, CLng(Scalar("SELECT Stato FROM Accessi_multiAbb WHERE idLog = @p0", oggi)))
+        Assert.Equal(1L, CLng(Scalar("SELECT Stato FROM Accessi_multiAbb WHERE idLog = @p0", ieri)))
+        Assert.Equal(a2, CInt(Scalar("SELECT idAbb FROM Accessi WHERE ID = @p0", ieri)))
+    End Sub
+
+    Private Shared Sub DefaultBands(Optional closed As String = "0000000")
+        Scalar("UPDATE Settings SET Val1 = @p0, Val2 = '08:00', Val3 = '12:00', Val4 = '19:00', Val5 = '22:00' WHERE Cod = 8", closed)
+    End Sub
+
+    <Fact>
+    Public Sub X4_ReaderRecordsBecomeAccessesByTimeBandWithAnomaliesAndSeveralSubscriptions()
+        DefaultBands()
+        Dim d = NewDisc("X4 Sala")
+        Dim t = NewReader("X4 Tornello", 60, d)
+        Dim u = NewUser("Lettori")
+        Dim tutto = NewAbb(u, "X4 Open", maxIng:=5)
+        Dim mattino = NewAbb(u, "X4 Mattino", tz:=3)
+        Link(u, tutto, d)
+        Link(u, mattino, d)
+        Dim v = NewUser("Sconosciuti")
+        Records({u, Today.AddHours(10), t}, {u, Today.AddHours(10).AddSeconds(30), t}, {u, Today.AddHours(20), t},
+                {u, Today.AddHours(15), t, -1}, {v, Today.AddHours(10).AddMinutes(5), t})
+        Dim acc = Query("SELECT ID, idAbb, strftime('%H:%M', DataOra) AS h FROM Accessi WHERE idUser = @p0 AND idTerm = @p1 ORDER BY DataOra", u, t)
+        Assert.Equal({"10:00", "20:00"}, acc.Rows.Cast(Of DataRow).Select(Function(r) CStr(r("h"))))
+        Assert.Equal(mattino, CInt(acc.Rows(0)("idAbb")))
+        Assert.Equal(tutto, CInt(acc.Rows(1)("idAbb")))
+        Assert.Equal(1L, CLng(Scalar("SELECT COUNT(*) FROM Accessi_multiAbb WHERE idLog = @p0 AND Stato = 0", acc.Rows(0)("ID"))))
+        Assert.Equal(0L, CLng(Scalar("SELECT COUNT(*) FROM Accessi_multiAbb WHERE idLog = @p0", acc.Rows(1)("ID"))))
+        Dim dbg = Query("SELECT idUser, strftime('%H:%M:%S', DataOra) AS h FROM dbgAccessi WHERE idTerm = @p0 ORDER BY DataOra", t)
+        Assert.Equal({$"{u} 10:00:30", $"{v} 10:05:00"}, dbg.Rows.Cast(Of DataRow).Select(Function(r) $"{r("idUser")} {r("h")}"))
+        Ui(Sub() Run("aggiornaOggi"))
+        Dim oggi = Function() String.Join(", ", Ui(Function() MainForm.listOggi.Items.Cast(Of ListViewItem).Where(Function(i) i.Name = CStr(u)).Select(Function(i) i.Text).ToList))
+        Until(Function() oggi() = "Lettori Mario (20:00), Lettori Mario (10:00)", "today's list: " & oggi())
+    End Sub
+
+    <Fact>
+    Public Sub X4_SubscriptionChoiceRules_TwoDisciplinesOneSubscription_ClosedDay_DailyCap()
+        DefaultBands()
+        Dim d1 = NewDisc("X4 Pesi")
+        Dim d2 = NewDisc("X4 Corsi")
+        Dim t = NewReader("X4 Porta", 0, d1, d2)
+        Dim w = NewUser("Doppi")
+        Dim duo = NewAbb(w, "X4 Duo", tz:=3, maxIng:=1)
+        Link(w, duo, d1, d2)
+        Records({w, Today.AddHours(9), t})
+        Dim id = CInt(Scalar("SELECT ID FROM Accessi WHERE idUser = @p0 AND idAbb = @p1", w, duo))
+        Assert.Equal(0L, CLng(Scalar("SELECT COUNT(*) FROM Accessi_multiAbb WHERE idLog = @p0", id)))
+        Records({w, Today.AddHours(11), t})
+        Dim closed = New String("0"c, 7).Remove((CInt(Today.DayOfWeek) + 6) Mod 7, 1).Insert((CInt(Today.DayOfWeek) + 6) Mod 7, "1")
+        Scalar("UPDATE Accessi SET Stato = 2 WHERE ID = @p0", id)
+        DefaultBands(closed)
+        Try
+            Records({w, Today.AddHours(10), t})
+        Finally
+            DefaultBands()
+        End Try
+        Assert.Equal(0L, CLng(Scalar("SELECT COUNT(*) FROM Accessi WHERE idUser = @p0 AND Stato = 1", w)))
+        Assert.Equal({"11:00", "10:00"}, Query("SELECT strftime('%H:%M', DataOra) AS h FROM dbgAccessi WHERE idUser = @p0 ORDER BY ID", w).Rows.Cast(Of DataRow).Select(Function(r) CStr(r("h"))))
+    End Sub
+
+    Private Shared Function RunUntilTrue(routine As String) As Boolean
+        Until(Function() CBool(Ui(Function() Run(routine))), routine & " failed")
+        Return True
+    End Function
+
+    <Fact>
+    Public Sub X5_SubscriptionStatesExpireRunOutAndComeBackAndExpiringOnesAreListed()
+        Scalar("UPDATE Settings SET Val1 = '1', Val3 = '15', Val5 = '3' WHERE Cod = 3")
+        Dim p = NewUser("Scadenze")
+        Dim scaduto = NewAbb(p, "X5 Scaduto", Today.AddDays(-40), Today.AddDays(-1))
+        Dim giorni = NewAbb(p, "X5 Dieci", maxGiorni:=2)
+        Acc(p, giorni, Today.AddDays(-3).AddHours(9))
+        Acc(p, giorni, Today.AddDays(-2).AddHours(9))
+        Dim esaurito = NewAbb(p, "X5 Uno al giorno", maxIng:=1)
+        Acc(p, esaurito, Today.AddHours(8))
+        Dim rientra = NewAbb(p, "X5 Di nuovo", maxIng:=1, stato:=3)
+        Acc(p, rientra, Today.AddDays(-1).AddHours(8))
+        Dim q = NewUser("Inscadenza")
+        NewAbb(q, "X5 Breve", al:=Today.AddDays(5))
+        Dim r = NewUser("Residui")
+        Dim pochi = NewAbb(r, "X5 Cinque", maxGiorni:=5)
+        For i = 1 To 3
+            Acc(r, pochi, Today.AddDays(-i).AddHours(9))
+        Next
+        Dim states = Function() String.Join(",", {scaduto, giorni, esaurito, rientra, pochi}.Select(Function(i) Stato("Link_UserAbb", i)))
+        RunUntilTrue("aggiornaAbb")
+        Until(Function() states() = "0,0,3,1,1", "states: " & states())
+        RunUntilTrue("aggiornaAbb")
+        Assert.Equal(1L, CLng(Scalar("SELECT COUNT(*) FROM LogsScadenze WHERE idAbb = @p0", scaduto)))
+        Assert.Equal(1L, CLng(Scalar("SELECT COUNT(*) FROM LogsScadenze WHERE idAbb = @p0", giorni)))
+        Assert.Equal(0L, CLng(Scalar("SELECT COUNT(*) FROM LogsScadenze WHERE idAbb IN (@p0, @p1, @p2)", esaurito, rientra, pochi)))
+        Dim listed = Ui(Function() Ids(MainForm.listAbbScadenza))
+        Assert.Contains(CStr(q), listed)
+        Assert.Contains(CStr(r), listed)
+        Assert.DoesNotContain(CStr(p), listed)
+    End Sub
+
+    <Fact>
+    Public Sub X6_EnrolmentAndCertificateWarningsAreListedAndAClickOpensTheMember()
+        Scalar("UPDATE Settings SET Val1 = '1', Val3 = '15' WHERE Cod IN (4, 5)")
+        Dim c = {NewUser("Avvisi", "Uno"), NewUser("Avvisi", "Due"), NewUser("Avvisi", "Tre"), NewUser("Avvisi", "Quattro")}
+        Dim fine = {Nothing, Today.AddDays(-3), Today.AddDays(5), Today.AddDays(200)}
+        For i = 0 To 3
+            NewAbb(c(i), "X6 Open " & i)
+            If i = 0 Then Continue For
+            Ins("INSERT INTO Certificati(idUser,Descrizione,DataPresentazione,DataScadenza,Note) VALUES(@p0,'Non agonistico',@p1,@p2,'')", c(i), Today.AddYears(-1), fine(i))
+            Ins("INSERT INTO Iscrizioni(idUser,DataInizio,DataFine,Importo,Stato) VALUES(@p0,@p1,@p2,0,1)", c(i), Today.AddYears(-1), fine(i))
+        Next
+        RunUntilTrue("aggiornaAbb")
+        Assert.True(CBool(Ui(Function() Run("aggiornaCert"))))
+        For Each l In {"listCertScadenza", "listUserScad"}
+            Dim colours = Ui(Function()
+                                 Dim lv = CType(CallByName(MainForm, l, CallType.Get), ListView)
+                                 Return c.Select(Function(id) If(lv.Items.ContainsKey(CStr(id)), lv.Items(CStr(id)).ForeColor.Name, "-")).ToList
+                             End Function)
+            Assert.Equal({"Crimson", "Crimson", "SaddleBrown", "-"}, colours)
+        Next
+        Ui(Sub()
+               MainForm.listCertScadenza.Items(CStr(c(1))).Selected = True
+               GetType(frmMain).GetMethod("Utenti_MouseClick", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(MainForm, {MainForm.listCertScadenza, New MouseEventArgs(MouseButtons.Left, 1, 5, 5, 0)})
+           End Sub)
+        Assert.Equal(c(1), Ui(Function() MainForm.SEL_Utente.id))
+        Assert.Equal("tabUtenti", Ui(Function() MainForm.tabWellness.SelectedTab.Name))
+        Ui(Sub() MainForm.tabWellness.SelectedTab = MainForm.tabPrincipale)
+    End Sub
+
+    <Fact>
+    Public Sub D1_CheckInPopUpShowsTheMemberWithinTheDelayAndItsSettingsApply()
+        Dialog("frmSettings", Sub() Ui(Sub() Click(MainForm, "PopUp_Conf_Click")),
+               Sub(f)
+                   Dim s = CType(f, frmSettings)
+                   s.ckPopUp_iscr.Checked = False
+                   s.nPopupDurata.Value = 1
+                   Click(s, "Salva_Click")
+               End Sub)
+        Assert.Equal("1,1,1,0,1,1,1", String.Join(",", Query("SELECT Val1,Val2,Val3,Val4,Val5,Val6,Val8 FROM Settings WHERE Cod = 1").Rows(0).ItemArray))
+        Dim d = NewDisc("D1 Sala")
+        Dim t = NewReader("D1 Ingresso", 0, d)
+        Dim m = NewUser("Popup")
+        Dim a = NewAbb(m, "D1 Open", al:=Today.AddDays(30))
+        Link(m, a, d)
+        Dim adesso = Now.AddTicks(-(Now.Ticks Mod TimeSpan.TicksPerSecond))
+        Records({m, adesso.AddHours(-1), t})
+        Thread.Sleep(500)
+        Assert.False(Ui(Function() frmPopUp1.Visible))
+        Records({m, adesso, t})
+        Until(Function() Ui(Function() frmPopUp1.Visible), "pop-up not shown", 5)
+        Dim shown = Ui(Function() String.Join("|", {"lNome", "lAbb", "lAbbData", "lTerm"}.Select(Function(n) Ctl(Of Label)(frmPopUp1, n).Text)) & "|" & Ctl(Of Label)(frmPopUp1, "lIscr").Visible)
+        Assert.Equal($"POPUP MARIO|Abbonamento 'D1 Open'|valido fino al {Today.AddDays(30):dd/MM/yyyy}|Accesso su D1 INGRESSO|False", shown)
         Until(Function() Not Ui(Function() frmPopUp1.Visible), "pop-up not hidden", 5)
+        Ui(Sub() Click(MainForm, "PopUp_Test_Click"))
+        Until(Function() Ui(Function() frmPopUp1.Visible AndAlso Ctl(Of Label)(frmPopUp1, "lNome").Text = "COGNOME NOME"), "test pop-up not shown", 5)
+        Until(Function() Not Ui(Function() frmPopUp1.Visible), "test pop-up not hidden", 5)
     End Sub
 End Class

@@ -149,7 +149,7 @@ Public Class MembersTests
         Assert.Equal("Campo 'TESSERA' può contenere solo valori numerici!", Add(c, "Sara", "12a", fresh:=False))
         Assert.Equal("Campo 'PASSWORD' può contenere solo valori numerici!", Add(c, "Sara", psw:="9x", fresh:=False))
         Assert.Equal($"{taken}{NL}{NL}La tessera inserita è già in uso da:{NL}{NL}{who}", Add(c, "Sara", "0" & taken, fresh:=False))
-        Assert.Equal($"7351{NL}{NL}La password inserita è già in uso da:{NL}{NL}{who}", Add(c, "Sara", psw:="073510", fresh:=False))
+        Assert.Equal($"7351{vbCrLf}{vbCrLf}La password inserita è già in uso da:{vbCrLf}{vbCrLf}{who}", Add(c, "Sara", psw:="073510", fresh:=False))
         Assert.Equal(0L, CLng(Scalar("SELECT COUNT(*) FROM Utenti WHERE Cognome = @p0", c)))
         Answers.Enqueue("Yes")
         Assert.StartsWith("Inserire un valore casuale per 'Password' ?", Add(c, "Sara", "000", "00", fresh:=False))
@@ -189,7 +189,7 @@ Public Class MembersTests
         Query("INSERT INTO Abbonamenti (Descrizione) VALUES (@p0)", tag & "Annuale")
         Query("INSERT INTO Link_UserAbb (idUser, idAbb, DataInizio, DataFine, Importo) VALUES (@p0, (SELECT ID FROM Abbonamenti WHERE Descrizione = @p1), @p2, @p2, 10)", id, tag & "Annuale", Today)
         Dim link = Scalar("SELECT ID FROM Link_UserAbb WHERE idUser = @p0", id)
-        Query("INSERT INTO Pagamenti (idUser, idOggetto, CosaPag, Importo, Stato) VALUES (@p0, @p1, 1, 10, 1)", id, link)
+        Query("INSERT INTO Pagamenti (idUser, idOggetto, CosaPag, DataPag, Importo, Stato) VALUES (@p0, @p1, 1, @p2, 10, 1)", id, link, Today)
         Pick(id)
         Ui(Sub() Click(MainForm, "DelUser_Click"))
         Assert.Equal($"{tag}Grigi NomeGrigi [{id}] sta per essere cancellato.{NL}{NL}Continuare?", TakeMessages())
@@ -201,6 +201,7 @@ Public Class MembersTests
         Assert.Equal(2L, CLng(Scalar("SELECT Stato FROM Pagamenti WHERE idOggetto = @p0 AND CosaPag = 1", link)))
         Assert.False(Directory.Exists(Path.Combine(Iscritti, id.ToString)))
         Ui(Sub() Assert.False(MainForm.listUtenti.Items.ContainsKey(id.ToString)))
+        TakeMessages()
         Assert.Equal("", Add(tag & "Riuso", "Card", card))
     End Sub
 
@@ -327,6 +328,7 @@ Public Class MembersTests
         Dim deletedId = Member("Stagno")
         Answers.Enqueue("Yes")
         Ui(Sub() Click(MainForm, "DelUser_Click"))
+        TakeMessages()
         Dim deleted = Directory.CreateDirectory(Path.Combine(Iscritti, deletedId.ToString)).FullName
         Dim orphan = Directory.CreateDirectory(Path.Combine(Iscritti, (900000000 + rnd.Next(1000000)).ToString, "Pic")).Parent.FullName
         Dim named = Directory.CreateDirectory(Path.Combine(Iscritti, tag & "copia")).FullName

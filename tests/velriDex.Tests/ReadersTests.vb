@@ -15,8 +15,8 @@ Public Class ReadersTests
         Return Ui(Function() m.Invoke(MainForm, args))
     End Function
 
-    Private Shared Sub WriteReader(name As String, ip As String, Optional extra As String = "")
-        File.WriteAllText(Path.Combine(Dev, $"reader_{name}.json"), $"{{""online"": true, ""net"": {{""ip"": ""{ip}"", ""port"": 5010}}{extra}}}")
+    Private Shared Sub WriteReader(name As String, ip As String, Optional extra As String = "", Optional port As Integer = 5010)
+        File.WriteAllText(Path.Combine(Dev, $"reader_{name}.json"), $"{{""online"": true, ""net"": {{""ip"": ""{ip}"", ""port"": {port}}}{extra}}}")
     End Sub
 
     Private Shared Function Js(name As String) As JObject
@@ -114,7 +114,7 @@ Public Class ReadersTests
     Private Shared Sub WaitFor(cond As Func(Of Boolean), Optional seconds As Integer = 20)
         Dim limit = Now.AddSeconds(seconds)
         Do Until cond()
-            If Now > limit Then Throw New TimeoutException(TakeMessages())
+            If Now > limit Then Process.Start("import", "-window root /tmp/jobR/fail.png").WaitForExit() : Throw New TimeoutException(TakeMessages())
             Thread.Sleep(200)
         Loop
     End Sub
@@ -129,6 +129,19 @@ Public Class ReadersTests
                       Run("aggiornaTerm", li)
                       Return li.ImageIndex
                   End Function)
+    End Function
+
+    Private Shared Function Template(seed As Integer) As Byte()
+        Return Enumerable.Range(0, 512).Select(Function(i) CByte((i * seed + 3) Mod 256)).ToArray
+    End Function
+
+    ' A template as UtentiFP keeps it: each byte as three digits, each digit d written 9-d.
+    Private Shared Function Digits(t As Byte()) As String
+        Return String.Concat(t.Select(Function(b) (999 - b).ToString("000")))
+    End Function
+
+    Private Shared Function Users(name As String) As String()
+        Return Js(name)("users").Children(Of JProperty).Select(Function(p) p.Name).OrderBy(Function(x) x).ToArray
     End Function
 
     <Fact>
@@ -180,7 +193,7 @@ Public Class ReadersTests
     Public Sub R3_InitialiseAReaderOfEachFamily()
         Dim stale = ", ""clockOffsetSec"": 7200, ""users"": {""5"": {""card"": ""1""}}, ""records"": [{""time"": ""2020-01-01 10:00:00"", ""user"": 5}]"
         WriteReader("r3av", "127.0.0.31", stale)
-        WriteReader("r3cv", "127.0.0.32", stale)
+        WriteReader("r3cv", "127.0.0.32", stale, 2000)
         WriteReader("r3com", "127.0.0.33", stale)
         Dim av = NewReader("R3 M6-PRO", 9, "127.0.0.31"), cv = NewReader("R3 M3", 10, "127.0.0.32"), com = NewReader("R3 M4-XP", 15, "127.0.0.33")
         For Each id In {av, cv, com}
@@ -281,7 +294,7 @@ Public Class ReadersTests
     <Fact>
     Public Sub R5_DownloadFromCvAndAvComReaders_UnknownCodes_RecordingOff_AndPendingTimeZones()
         Dim a = Member("R5 Bianchi", "1234567", ""), b = Member("R5 Verdi", "", "8642"), c = Member("R5 Neri", "7150003", "")
-        WriteReader("r5cv", "127.0.0.52")
+        WriteReader("r5cv", "127.0.0.52", port:=2000)
         WriteReader("r5com", "127.0.0.53")
         WriteReader("r5off", "127.0.0.54")
         Dim cv = NewReader("R5 M3", 10, "127.0.0.52", a(1), b(1)), com = NewReader("R5 M6-XP", 16, "127.0.0.53", c(1))
@@ -316,6 +329,193 @@ Public Class ReadersTests
         For Each n In {"r5cv", "r5com", "r5off"}
             Assert.Empty(Js(n)("records"))
         Next
+    End Sub
+
+    <Fact>
+    Public Sub R6_SyncTheMembersThatAreDue_CardsPinsFingerprintsTimeZones_AndRemoveBlockedOnes()
+        Dim a = Member("R6 Card", "7160001", ""), b = Member("R6 Pin", "", "4455", 3), c = Member("R6 Nothing", "", "")
+        Dim d = Member("R6 Blocked", "7160004", ""), f = Member("R6 PlanBlocked", "7160006", "")
+        Ins("INSERT INTO Link_UserAbb (idUser, idAbb, DataInizio, DataFine, Stato, TimeZone) VALUES (@p0, 0, @p1, @p2, 1, 5)", b(0), Today, Today.AddDays(9))
+        Scalar("UPDATE Abbonamenti SET Bloccato = 1 WHERE Descrizione = 'A R6 PlanBlocked'")
+        Ins("INSERT INTO UtentiFP (idUser, TermType, nData1, sData1, nData2, sData2) VALUES (@p0, 2, 512, @p1, 512, @p2)", a(0), Digits(Template(7)), Digits(Template(11)))
+        Dim discs = {a(1), b(1), c(1), d(1), f(1)}
+        WriteReader("r6av", "127.0.0.61")
+        WriteReader("r6com", "127.0.0.62")
+        WriteReader("r6cv", "127.0.0.63", port:=2000)
+        Dim ids = {NewReader("R6 M6", 7, "127.0.0.61", discs), NewReader("R6 M6-XP", 16, "127.0.0.62", discs), NewReader("R6 M3", 10, "127.0.0.63", discs)}
+        For Each id In ids
+            Init(id)
+        Next
+        Exclusive(Sub()
+                      For Each id In ids
+                          Assert.True(CBool(Run("syncUtenti", id)))
+                      Next
+                  End Sub)
+        Dim expected = {a(0), b(0), d(0)}.Select(Function(x) x.ToString).OrderBy(Function(x) x).ToArray
+        Assert.Equal(expected, Users("r6av"))
+        Assert.Equal(expected, Users("r6com"))
+        Dim av = Js("r6av")("users"), com = Js("r6com")("users"), cv = Js("r6cv")("users")
+        Assert.Equal({"7160001", "", "2", Today.AddDays(30).ToString("dd/MM/yy")}, {"card", "pwd", "group", "name"}.Select(Function(k) CStr(av(a(0).ToString)(k))).ToArray)
+        Assert.Equal({"", "4455", "7"}, {"card", "pwd", "group"}.Select(Function(k) CStr(av(b(0).ToString)(k))).ToArray)
+        Assert.Equal({"4455", "7"}, {"pwd", "group"}.Select(Function(k) CStr(com(b(0).ToString)(k))).ToArray)
+        For Each n In {"r6av", "r6com"}
+            Assert.Equal(Convert.ToBase64String(Template(7)), CStr(Js(n)("fp")(a(0) & "_0")))
+            Assert.Equal(Convert.ToBase64String(Template(11)), CStr(Js(n)("fp")(a(0) & "_1")))
+        Next
+        Assert.Equal({"006D40C1", "FFFFFF"}, {"card", "pwd"}.Select(Function(k) CStr(cv(a(0).ToString.PadLeft(6, "0"c))(k))).ToArray)
+        Assert.Equal({"44550000", "FFFFFF", "7"}, {"card", "pwd", "group"}.Select(Function(k) CStr(cv(b(0).ToString.PadLeft(6, "0"c))(k))).ToArray)
+        Assert.Equal(3, cv.Count)
+        Assert.Equal(3L, CLng(Scalar($"SELECT COUNT(*) FROM Rdr{ids(2)}_term")))
+
+        Scalar("UPDATE Utenti SET Stato = 0 WHERE ID = @p0", d(0))
+        Scalar("UPDATE Utenti SET Card = '7160011' WHERE ID = @p0", a(0))
+        Exclusive(Sub()
+                      For Each id In ids
+                          Assert.True(CBool(Run("syncUtenti", id)))
+                      Next
+                  End Sub)
+        expected = {a(0), b(0)}.Select(Function(x) x.ToString).OrderBy(Function(x) x).ToArray
+        Assert.Equal(expected, Users("r6av"))
+        Assert.Equal(expected, Users("r6com"))
+        Assert.Equal(2, Js("r6cv")("users").Count)
+        Assert.Equal("7160011", CStr(Js("r6av")("users")(a(0).ToString)("card")))
+        Assert.Equal("006D40CB", CStr(Js("r6cv")("users")(a(0).ToString.PadLeft(6, "0"c))("card")))
+        Assert.Equal("7160011", CStr(Scalar($"SELECT Card FROM Rdr{ids(0)}_term WHERE idUser = @p0", a(0))))
+        Assert.Equal(0L, CLng(Scalar($"SELECT COUNT(*) FROM Rdr{ids(1)}_term WHERE idUser = @p0", d(0))))
+    End Sub
+
+    <Fact>
+    Public Sub R7_OpenAReadersDoorFromThePc()
+        WriteReader("r7", "127.0.0.71")
+        WriteReader("r7cv", "127.0.0.72", port:=2000)
+        WriteReader("r7off", "127.0.0.73", ", ""online"": false")
+        Dim id = NewReader("R7 M4-PRO", 12, "127.0.0.71"), cv = NewReader("R7 M3", 10, "127.0.0.72"), off = NewReader("R7 off", 15, "127.0.0.73")
+        Init(id)
+        ' "Aziona" on the green reader's menu; a rebuild of the list drops a pending request, so the click is repeated then.
+        WaitFor(Function()
+                    If CInt(Js("r7")("door")("opens")) > 0 Then Return True
+                    Ui(Sub()
+                           Dim li = MainForm.listMainTerm.Items(id.ToString)
+                           If MainForm.tmp_aproID <> 0 OrElse sync_Apri <> 0 OrElse li Is Nothing OrElse li.ImageIndex <> 1 Then Return
+                           MainForm.listMainTerm.SelectedItems.Clear()
+                           li.Selected = True
+                           Run("contexMenu_Lettori_ItemClicked", MainForm.contexMenu_Lettori, New ToolStripItemClickedEventArgs(Nothing))
+                       End Sub)
+                    Return False
+                End Function, 30)
+        Assert.NotNull(Scalar("SELECT ID FROM LogsOp WHERE Log LIKE @p0", $"Comandata apertura lettore n.{id} 'R7 M4-PRO ({id})'"))
+
+        TakeMessages()
+        Run("AzionaLettore", cv)
+        Dim door = Js("r7cv")("door")
+        Assert.Equal({"1", "False"}, {CStr(door("opens")), CStr(door("isOpen"))})
+        Assert.Equal("127.0.0.72:2000", CStr(Js("r7cv")("cfg")("remote")))
+        Run("AzionaLettore", off)
+        Assert.Equal("Apertura fallita.", TakeMessages())
+        Assert.Equal(0, sync_Apri)
+    End Sub
+
+    <Fact>
+    Public Sub R8_FingerprintBackupFromAnI955_AndLockingTheReader()
+        Dim g = Member("R8 Finger", "7180001", "")
+        WriteReader("r8", "127.0.0.81")
+        Dim id = NewReader("R8 i955", 6, "127.0.0.81", g(1))
+        Pick(id)
+        OnForm("Form") = Sub(f)
+                             f.Controls.OfType(Of TextBox).First.Text = "1111"
+                             f.Controls.OfType(Of Button).First(Function(b) b.Text = "OK").PerformClick()
+                         End Sub
+        Assert.True(CBool(Run("InitTerm")))
+        Answers.Enqueue("Yes")
+        TakeMessages()
+        Pick(id)
+        Exclusive(Sub()
+                      Dim j = Js("r8")
+                      j("users")(g(0).ToString) = JObject.Parse("{""card"": ""7180001""}")
+                      j("fp") = New JObject From {{g(0) & "_0", Convert.ToBase64String(Template(5))}, {g(0) & "_1", Convert.ToBase64String(Template(13))}}
+                      File.WriteAllText(Path.Combine(Dev, "reader_r8.json"), j.ToString)
+                      Click(MainForm, "BackupFP_Click")
+                      Assert.Equal(id, MainForm.forzaBackupFP_Term)
+                      Assert.True(CBool(Run("scaricaAccessi", id)))
+                  End Sub)
+        Assert.Contains("Processo di backup avviato.", TakeMessages())
+        Assert.Equal(0, Ui(Function() MainForm.forzaBackupFP_Term))
+        Dim fp = Query("SELECT * FROM UtentiFP WHERE idUser = @p0", g(0))
+        Assert.Equal(1, fp.Rows.Count)
+        Assert.Equal({Digits(Template(5)), Digits(Template(13))}, {CStr(fp.Rows(0)("sData1")), CStr(fp.Rows(0)("sData2"))})
+        Assert.Equal(512L, CLng(fp.Rows(0)("nData2")))
+
+        Answers.Enqueue("No")
+        Pick(id)
+        Ui(Sub() Click(MainForm, "TermLock_Click"))
+        Assert.Equal(2L, CLng(Scalar("SELECT Sync FROM Lettori WHERE ID = @p0", id)))
+        Answers.Enqueue("Yes")
+        Ui(Sub() Click(MainForm, "TermLock_Click"))
+        Assert.Equal(0L, CLng(Scalar("SELECT Sync FROM Lettori WHERE ID = @p0", id)))
+        Assert.Equal("NON INIZIALIZZATO", Ui(Function() MainForm.lTermStato.Text))
+        Assert.False(Ui(Function() MainForm.TermLock.Enabled OrElse MainForm.BackupFP.Enabled))
+        Assert.Equal(4, Icon(id))
+    End Sub
+
+    <Fact>
+    Public Sub R9_NetworkSettingsOfAUsbReader()
+        File.WriteAllText(Path.Combine(Dev, "reader_r9.json"), "{""online"": true, ""usb"": true, ""net"": {""ip"": ""10.0.0.9"", ""mask"": ""255.255.255.0"", ""gw"": ""10.0.0.1"", ""server"": ""10.0.0.2"", ""mac"": ""00-11-22-33-44-5A""}}")
+        Dim id = NewReader("R9 M6-PRO usb", 9, "")
+        Assert.Equal({2L, 0L}, {CLng(Scalar("SELECT Mode FROM Lettori WHERE ID = @p0", id)), CLng(Scalar("SELECT Port FROM Lettori WHERE ID = @p0", id))})
+        Dim net = Function() As frmDevice_AV_net
+                      Pick(id)
+                      MainForm.BeginInvoke(New MethodInvoker(Sub() Click(MainForm, "bu_usb_net_set_Click")))
+                      Dim f As frmDevice_AV_net = Nothing
+                      WaitFor(Function()
+                                  f = Ui(Function() Application.OpenForms.OfType(Of frmDevice_AV_net).FirstOrDefault)
+                                  Return Messages.Count > 0 OrElse f IsNot Nothing AndAlso Ui(Function() Ctl(Of Panel)(f, "pan_rete").Visible)
+                              End Function)
+                      Return f
+                  End Function
+        TakeMessages()
+        Dim w = net()
+        Assert.Equal({"10.0.0.9", "255.255.255.0", "10.0.0.1", "10.0.0.2", "00-11-22-33-44-5A"}, Ui(Function() {Ctl(Of TextBox)(w, "txIP").Text, Ctl(Of TextBox)(w, "txMask").Text, Ctl(Of TextBox)(w, "txGate").Text, Ctl(Of TextBox)(w, "txServer").Text, Ctl(Of TextBox)(w, "txMAC").Text}))
+        Ui(Sub()
+               Ctl(Of TextBox)(w, "txIP").Text = "300.1.2.3"
+               Click(w, "setIP_Click")
+               Ctl(Of TextBox)(w, "txIP").Text = "127.0.0.91"
+               Click(w, "setIP_Click")
+               Ctl(Of TextBox)(w, "txMask").Text = ""
+               Click(w, "setMask_Click")
+               Ctl(Of TextBox)(w, "txGate").Text = "127.0.0.1"
+               Click(w, "setGate_Click")
+               Ctl(Of TextBox)(w, "Tb_Port").Text = "5020"
+               Click(w, "Bu_SetPort_Click")
+               Ctl(Of ComboBox)(w, "Cb_ConnectionState").Text = "Client"
+               Click(w, "Button1_Click_1")
+               Click(w, "Chiudi_Click")
+           End Sub)
+        Assert.Equal("Indirizzo IP non valido | Nuovo IP: 127.0.0.91 | Subnet Mask non valido | Nuovo Gateway: 127.0.0.1 | Port Set correctly", TakeMessages())
+        Dim n = Js("r9")("net")
+        Assert.Equal({"127.0.0.91", "255.255.255.0", "127.0.0.1", "5020", "1"}, {"ip", "mask", "gw", "port", "mode"}.Select(Function(k) CStr(n(k))).ToArray)
+        WaitFor(Function() sync_Init = 0)
+
+        File.WriteAllText(Path.Combine(Dev, "reader_r9.json"), "{""online"": true, ""usb"": true}")
+        net()
+        WaitFor(Function() Ui(Function() Not Application.OpenForms.OfType(Of frmDevice_AV_net).Any))
+        Assert.Contains("Lettura parametri di rete fallita!", TakeMessages())
+        File.Delete(Path.Combine(Dev, "reader_r9.json"))
+    End Sub
+
+    <Fact>
+    Public Sub R10_UsbScannerPlugAndUnplugSwitchTheEnrolmentButtons()
+        Dim sc = Path.Combine(Dev, "scanner.json"), before = If(File.Exists(sc), File.ReadAllText(sc), Nothing)
+        Dim buttons = Function() Ui(Function() {MainForm.User_regFP.Enabled, MainForm.User_regFP_2.Enabled})
+        Try
+            File.WriteAllText(sc, "{""plugged"": true, ""finger"": ""scanner.json""}")
+            WaitFor(Function() buttons().All(Function(x) x))
+            File.WriteAllText(sc, "{""plugged"": false}")
+            WaitFor(Function() Not buttons().Any(Function(x) x))
+            File.WriteAllText(sc, "{""plugged"": true, ""finger"": ""scanner.json""}")
+            WaitFor(Function() buttons().All(Function(x) x))
+        Finally
+            If before Is Nothing Then File.Delete(sc) Else File.WriteAllText(sc, before)
+        End Try
     End Sub
 
 End Class
