@@ -114,7 +114,7 @@ Public Class ReadersTests
     Private Shared Sub WaitFor(cond As Func(Of Boolean), Optional seconds As Integer = 20)
         Dim limit = Now.AddSeconds(seconds)
         Do Until cond()
-            If Now > limit Then Process.Start("import", "-window root /tmp/jobR/fail.png").WaitForExit() : Throw New TimeoutException(TakeMessages())
+            If Now > limit Then Process.Start("import", "-window root /tmp/jobR/fail.png").WaitForExit() : Throw New TimeoutException(TakeMessages() & Ui(Function() $" apri={sync_Apri} init={sync_Init} term={sync_Term} ut={sync_Utenti} bio={sync_Bio} apro={MainForm.tmp_aproID} l={MainForm.lTerm.Text} icons={String.Join(",", MainForm.listMainTerm.Items.Cast(Of ListViewItem).Select(Function(x) x.Name & ":" & x.ImageIndex))}"))
             Thread.Sleep(200)
         Loop
     End Sub
