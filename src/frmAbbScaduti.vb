@@ -105,7 +105,7 @@ Public Class frmAbbScaduti
         lAl.Enabled = rData.Checked
         SalvaDate()
     End Sub
-    Private Sub dDal_ValueChanged(sender As Object, e As EventArgs) Handles dDal.TextChanged
+    Private Sub dDal_ValueChanged(sender As Object, e As EventArgs) Handles dDal.ValueChanged
         ' The flag stops the two pickers from re-entering each other's handlers when one moves the
         ' other. It keeps dDal no later than dAl.
         If Not tmpWorkData Then
@@ -117,7 +117,7 @@ Public Class frmAbbScaduti
             tmpWorkData = False
         End If
     End Sub
-    Private Sub dAl_ValueChanged(sender As Object, e As EventArgs) Handles dAl.TextChanged
+    Private Sub dAl_ValueChanged(sender As Object, e As EventArgs) Handles dAl.ValueChanged
         If Not tmpWorkData Then
             tmpWorkData = True
             If dAl.Value < dDal.Value Then

@@ -150,7 +150,7 @@ Public Class frmAccessi
     ''' tmpWorkData stops this handler and dAl's handler from re-entering when one picker moves the
     ''' other. The pair keeps dDal &lt;= dAl.
     ''' </summary>
-    Private Sub dDal_ValueChanged(sender As Object, e As EventArgs) Handles dDal.TextChanged
+    Private Sub dDal_ValueChanged(sender As Object, e As EventArgs) Handles dDal.ValueChanged
         If Not tmpWorkData Then
             tmpWorkData = True
             If dDal.Value > dAl.Value Then
@@ -162,7 +162,7 @@ Public Class frmAccessi
 
     End Sub
 
-    Private Sub dAl_ValueChanged(sender As Object, e As EventArgs) Handles dAl.TextChanged
+    Private Sub dAl_ValueChanged(sender As Object, e As EventArgs) Handles dAl.ValueChanged
         If Not tmpWorkData Then
             tmpWorkData = True
             If dAl.Value < dDal.Value Then

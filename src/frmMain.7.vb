@@ -653,7 +653,7 @@ Partial Public Class frmMain
                             For Each rwU In dtAbb.Rows
                                 Dim idAb As Integer = CType(rwU(0), Integer)
                                 Dim nA As New ia_abbonamento_utente(cn, idAb)
-                                If AbbColl.Any(Function(a) a.idUser = idAb) Then Continue For
+                                If AbbColl.Any(Function(a) a.id = idAb) Then Continue For
                                 If nA.valid_today Then AbbColl.Add(nA)
                             Next
                             ConA = AbbColl.Count > 1

@@ -87,7 +87,7 @@ Public Class frmPagList
                 ' The text includes the id so that the cOgg.Text match below is unambiguous.
                 Dim newAbbStr As String = String.Format("Iscrizione n.{0}: dal {1} al {2}", i.id, Format(i.DataInizio, "dd/MM/yyyy"), Format(i.Datafine, "dd/MM/yyyy"))
 
-                If ogg IsNot Nothing AndAlso ogg.tipo = cosa_paga.iscrizione And i.id = ogg.id Then sel = newAbbStr
+                If ogg IsNot Nothing AndAlso ogg.tipo = cosa_paga.iscrizione AndAlso i.id = ogg.id Then sel = newAbbStr
 
                 cOgg.Items.Add(newAbbStr)
                 listOgg.Add(i)

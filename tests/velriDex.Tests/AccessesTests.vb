@@ -66,18 +66,20 @@ Public Class AccessesTests
     End Sub
 
     ' Opens a dialog through a handler; fill acts on it once it shows and must close it.
-    ' Opens a form with open(); fill acts on it once it shows, and closes it if left open.
+    ' Opens a form with open(); fill acts on it from its own message loop once it shows (so the
+    ' message boxes it raises are answered), and closes it if left open.
     Private Shared Sub Dialog(formType As String, open As Action, fill As Action(Of Form))
         Dim err As Exception = Nothing, shown As Boolean
-        OnForm(formType) = Sub(f)
-                               shown = True
-                               Try
-                                   fill(f)
-                               Catch ex As Exception
-                                   err = ex
-                               End Try
-                               If f.Visible AndAlso f.DialogResult = DialogResult.None Then f.Close()
-                           End Sub
+        OnForm(formType) = Sub(f) f.BeginInvoke(New MethodInvoker(
+            Sub()
+                shown = True
+                Try
+                    fill(f)
+                Catch ex As Exception
+                    err = ex
+                End Try
+                If f.Visible AndAlso f.DialogResult = DialogResult.None Then f.Close()
+            End Sub))
         open()
         If err IsNot Nothing Then Throw New Exception("in " & formType & ": " & err.Message, err)
         Assert.True(shown, formType & " did not open")
@@ -325,9 +327,9 @@ Public Class AccessesTests
         Next
         RunUntilTrue("aggiornaAbb")
         Assert.True(CBool(Ui(Function() Run("aggiornaCert"))))
-        For Each l In {"listCertScadenza", "listUserScad"}
+        For Each l In {1, 2}
             Dim colours = Ui(Function()
-                                 Dim lv = CType(CallByName(MainForm, l, CallType.Get), ListView)
+                                 Dim lv = If(l = 1, MainForm.listCertScadenza, MainForm.listUserScad)
                                  Return c.Select(Function(id) If(lv.Items.ContainsKey(CStr(id)), lv.Items(CStr(id)).ForeColor.Name, "-")).ToList
                              End Function)
             Assert.Equal({"Crimson", "Crimson", "SaddleBrown", "-"}, colours)
@@ -368,5 +370,53 @@ Public Class AccessesTests
         Ui(Sub() Click(MainForm, "PopUp_Test_Click"))
         Until(Function() Ui(Function() frmPopUp1.Visible AndAlso Ctl(Of Label)(frmPopUp1, "lNome").Text = "COGNOME NOME"), "test pop-up not shown", 5)
         Until(Function() Not Ui(Function() frmPopUp1.Visible), "test pop-up not hidden", 5)
+    End Sub
+
+    <Fact>
+    Public Sub D2_DualScreenGreetsOnTheMainReaderOnlyWithItsSettingsLogoAndColour()
+        If Ui(Function() MainForm.SEL_Strut_ID) = 0 Then
+            Ins("INSERT INTO Strutture(Descrizione,Email,Quota,Stato) VALUES('D2 Palestra','d2@example.com',0,1)")
+            Ui(Sub() MainForm.popolaStrutture())
+        End If
+        Using b As New Drawing.Bitmap(37, 23)
+            b.Save((Folder.Img & Ui(Function() MainForm.SEL_Strut_ID) & ".jpg").Replace("\", Path.DirectorySeparatorChar), Drawing.Imaging.ImageFormat.Jpeg)
+        End Using
+        Dim d = NewDisc("D2 Sala")
+        Dim main = NewReader("D2 Ingresso", 0, d)
+        Dim other = NewReader("D2 Retro", 0, d)
+        Dim colourErr As String = Nothing
+        Dialog("frmSettings", Sub() Ui(Sub() Click(MainForm, "Screen_Conf_Click")),
+               Sub(f)
+                   Dim s = CType(f, frmSettings)
+                   s.cScreen_lettore.SelectedIndex = s.cScreen_lettore.Items.IndexOf($"{main}.D2 Ingresso")
+                   s.txScreenMsgUser.Text = "Ciao, <nome> <cognome>!"
+                   s.ckScreen_custom.Checked = True
+                   s.txScreenCustom.Text = "Buon allenamento"
+                   s.nScreenDelay.Value = 1
+                   s.ckScreen_logo.Checked = True
+                   s.txColor.Text = "12345G"
+                   colourErr = If(s.lColorErr.Visible, s.lColorErr.Text, "")
+                   s.txColor.Text = "1E90FF"
+                   Assert.False(s.lColorErr.Visible)
+                   Click(s, "Salva_Click")
+               End Sub)
+        Assert.Equal("colore inserito non valido!", colourErr)
+        Assert.Equal($"1111111|1|{main}|Ciao, <nome> <cognome>!|Buon allenamento|1E90FF", String.Join("|", Query("SELECT substr(Val1, 1, 7), Val2, Val3, Val4, Val5, Val6 FROM Settings WHERE Cod = 7").Rows(0).ItemArray))
+        Assert.Equal("37 FF1E90FF", Ui(Function() $"{frmScreen1.pictCopri.BackgroundImage.Width} {frmScreen1.pictCopri.BackColor.ToArgb:X}"))
+        Dim u = NewUser("Schermo")
+        Dim a = NewAbb(u, "D2 Open", al:=Today.AddDays(90))
+        Link(u, a, d)
+        Ui(Sub() Click(MainForm, "Screen_OnOff_Click"))
+        Assert.True(Ui(Function() frmScreen1.Visible))
+        Dim before = Ui(Function() frmScreen1.lNome.Text)
+        Records({u, Today.AddHours(7), other})
+        Thread.Sleep(300)
+        Assert.Equal(before, Ui(Function() frmScreen1.lNome.Text))
+        Records({u, Today.AddHours(7).AddMinutes(1), main})
+        Until(Function() Ui(Function() frmScreen1.lNome.Text = "Ciao, Mario Schermo!" AndAlso Not frmScreen1.pictCopri.Visible), "screen not filled", 5)
+        Assert.Equal($"Abbonamento VALIDO fino al {Today.AddDays(90):dd/MM/yyyy}|Buon allenamento", Ui(Function() frmScreen1.lAbbScad.Text & "|" & frmScreen1.lCustom.Text))
+        Until(Function() Ui(Function() frmScreen1.pictCopri.Visible), "logo not back", 5)
+        Ui(Sub() Click(MainForm, "DualScreen_Click"))
+        Assert.False(Ui(Function() frmScreen1.Visible))
     End Sub
 End Class

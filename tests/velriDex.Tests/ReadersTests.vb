@@ -114,7 +114,7 @@ Public Class ReadersTests
     Private Shared Sub WaitFor(cond As Func(Of Boolean), Optional seconds As Integer = 20)
         Dim limit = Now.AddSeconds(seconds)
         Do Until cond()
-            If Now > limit Then Process.Start("import", "-window root /tmp/jobR/fail.png").WaitForExit() : Throw New TimeoutException(TakeMessages() & Ui(Function() $" apri={sync_Apri} init={sync_Init} term={sync_Term} ut={sync_Utenti} bio={sync_Bio} apro={MainForm.tmp_aproID} l={MainForm.lTerm.Text} icons={String.Join(",", MainForm.listMainTerm.Items.Cast(Of ListViewItem).Select(Function(x) x.Name & ":" & x.ImageIndex))}"))
+            If Now > limit Then Throw New TimeoutException(TakeMessages() & " | " & MainForm.lTerm.Text)
             Thread.Sleep(200)
         Loop
     End Sub
@@ -272,7 +272,7 @@ Public Class ReadersTests
         Assert.Equal(1, CInt(Ui(Function() MainForm.syncTerm(New w_device(id)))))
         File.WriteAllText(Path.Combine(Dev, "reader_r4.json"), "{""online"": false, ""net"": {""ip"": ""127.0.0.41"", ""port"": 5010}}")
         Assert.Equal(0, CInt(Ui(Function() MainForm.syncTerm(New w_device(id)))))
-        Scalar("UPDATE Lettori SET Address = '10.255.255.1' WHERE ID = @p0", id)
+        Scalar("UPDATE Lettori SET Address = '127.0.0' WHERE ID = @p0", id)
         Assert.Equal(0, Icon(id))
     End Sub
 
@@ -421,11 +421,19 @@ Public Class ReadersTests
         WriteReader("r8", "127.0.0.81")
         Dim id = NewReader("R8 i955", 6, "127.0.0.81", g(1))
         Pick(id)
-        OnForm("Form") = Sub(f)
-                             f.Controls.OfType(Of TextBox).First.Text = "1111"
-                             f.Controls.OfType(Of Button).First(Function(b) b.Text = "OK").PerformClick()
-                         End Sub
-        Assert.True(CBool(Run("InitTerm")))
+        ' TermSync runs InitTerm on a thread of its own and waits for it: the pin box is answered on that thread.
+        MainForm.BeginInvoke(New MethodInvoker(Sub() Click(MainForm, "TermSync_Click")))
+        Dim box As Form = Nothing
+        WaitFor(Function()
+                    box = Application.OpenForms.Cast(Of Form).FirstOrDefault(Function(x) x.GetType Is GetType(Form) AndAlso x.Visible)
+                    Return box IsNot Nothing
+                End Function)
+        box.Invoke(New MethodInvoker(Sub()
+                                         box.Controls.OfType(Of TextBox).First.Text = "1111"
+                                         box.Controls.OfType(Of Button).First(Function(b) b.Text = "OK").PerformClick()
+                                     End Sub))
+        WaitFor(Function() CLng(Scalar("SELECT Sync FROM Lettori WHERE ID = @p0", id)) = 2 AndAlso sync_Init = 0)
+        Assert.Equal("1111", CStr(Js("r8")("users")("999999")("pwd")))
         Answers.Enqueue("Yes")
         TakeMessages()
         Pick(id)
