@@ -256,15 +256,13 @@ Public Class frmPopUp
         ' the form after about 15 ticks of 250 ms (about 3.75 s), then fades for 250 ms.
         delayClose = durataMax * 1000
 
-        Me.Invoke(Sub()
-                      frmPopUp1.Visible = True
-                      frmPopUp1.Refresh()
-                      frmPopUp1.Activate()
-                  End Sub)
+        frmPopUp1.Visible = True
+        frmPopUp1.Refresh()
+        frmPopUp1.Activate()
     End Sub
 
     Private Sub bgPopup_DoWork(sender As Object, e As System.ComponentModel.DoWorkEventArgs) Handles bgPopUp.DoWork
-        popolaPopUp()
+        Me.Invoke(Sub() popolaPopUp())
     End Sub
 
     Private Sub bgChiudi_DoWork(sender As Object, e As System.ComponentModel.DoWorkEventArgs) Handles bgChiudi.DoWork

@@ -81,9 +81,10 @@ Public Class frmScreen
         End Using
     End Sub
 
-    Friend Sub popolaScreen(ByRef cn As SQLiteConnection)
+    Friend Sub popolaScreen(ByVal cn As SQLiteConnection)
         Dim idUser As Integer = nUser
         Dim uu As New ia_user(cn, nUser)
+        Me.Invoke(Sub()
 
         ' Running vertical offset in pixels for laying out the sections. It starts at 36, the
         ' designer top of pNome.
@@ -350,12 +351,13 @@ Public Class frmScreen
 
         ' Uncovering the form shows the data. This thread then waits delay seconds, 4 by default.
         pictCopri.Visible = False
+                  End Sub)
         Thread.Sleep(delay * 1000)
 
         ' idUser was captured at the start, so the logo comes back only if no newer check-in has
         ' replaced nUser during the wait. Otherwise the newer member's screen stays up.
         If nUser = idUser Then
-            pictCopri.Visible = True
+            Me.Invoke(Sub() pictCopri.Visible = True)
         End If
     End Sub
 

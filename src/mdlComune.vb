@@ -545,6 +545,8 @@ Module mdlComune
             dlg.description = "Ripristino ..."
             Dim ThCrea As New Threading.Thread(New Threading.ThreadStart(Sub()
                                                                              Try
+                                                                                 ' ShowDialog resets a DialogResult set before it opens: let it open first.
+                                                                                 Threading.Thread.Sleep(250)
                                                                                  ' The current .mdb, its .ldb lock file and the
                                                                                  ' .sqlite database are all removed first, so only
                                                                                  ' the restored file remains afterwards.

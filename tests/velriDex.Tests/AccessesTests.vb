@@ -92,10 +92,6 @@ Public Class AccessesTests
         Throw New Exception("no item " & value & " in " & c.Name)
     End Sub
 
-    Private Shared Function Run(name As String) As Object
-        Return GetType(frmMain).GetMethod(name, BindingFlags.Instance Or BindingFlags.NonPublic, Nothing, Type.EmptyTypes, Nothing).Invoke(MainForm, Nothing)
-    End Function
-
     Private Shared Function Ids(l As ListView) As List(Of String)
         Return l.Items.Cast(Of ListViewItem).Select(Function(i) i.Name).ToList
     End Function
@@ -247,7 +243,6 @@ Public Class AccessesTests
         Assert.Equal(0L, CLng(Scalar("SELECT COUNT(*) FROM Accessi_multiAbb WHERE idLog = @p0", acc.Rows(1)("ID"))))
         Dim dbg = Query("SELECT idUser, strftime('%H:%M:%S', DataOra) AS h FROM dbgAccessi WHERE idTerm = @p0 ORDER BY DataOra", t)
         Assert.Equal({$"{u} 10:00:30", $"{v} 10:05:00"}, dbg.Rows.Cast(Of DataRow).Select(Function(r) $"{r("idUser")} {r("h")}"))
-        Ui(Sub() Run("aggiornaOggi"))
         Dim oggi = Function() String.Join(", ", Ui(Function() MainForm.listOggi.Items.Cast(Of ListViewItem).Where(Function(i) i.Name = CStr(u)).Select(Function(i) i.Text).ToList))
         Until(Function() oggi() = "Lettori Mario (20:00), Lettori Mario (10:00)", "today's list: " & oggi())
     End Sub
@@ -277,9 +272,10 @@ Public Class AccessesTests
         Assert.Equal({"11:00", "10:00"}, Query("SELECT strftime('%H:%M', DataOra) AS h FROM dbgAccessi WHERE idUser = @p0 ORDER BY ID", w).Rows.Cast(Of DataRow).Select(Function(r) CStr(r("h"))))
     End Sub
 
-    Private Shared Function RunUntilTrue(routine As String) As Boolean
-        Until(Function() CBool(Ui(Function() Run(routine))), routine & " failed")
-        Return True
+    ' "id:colour" of a dashboard list's items, filled by the program's own monitoring threads
+    ' (their forzaRefresh_ flags make them run at once).
+    Private Shared Function Names(l As Func(Of ListView)) As String
+        Return "," & Ui(Function() String.Join(",", l().Items.Cast(Of ListViewItem).Select(Function(i) i.Name & ":" & i.ForeColor.Name))) & ","
     End Function
 
     <Fact>
@@ -287,7 +283,7 @@ Public Class AccessesTests
         Scalar("UPDATE Settings SET Val1 = '1', Val3 = '15', Val5 = '3' WHERE Cod = 3")
         Dim p = NewUser("Scadenze")
         Dim scaduto = NewAbb(p, "X5 Scaduto", Today.AddDays(-40), Today.AddDays(-1))
-        Dim giorni = NewAbb(p, "X5 Dieci", maxGiorni:=2)
+        Dim giorni = NewAbb(p, "X5 Due giorni", maxGiorni:=2)
         Acc(p, giorni, Today.AddDays(-3).AddHours(9))
         Acc(p, giorni, Today.AddDays(-2).AddHours(9))
         Dim esaurito = NewAbb(p, "X5 Uno al giorno", maxIng:=1)
@@ -302,16 +298,16 @@ Public Class AccessesTests
             Acc(r, pochi, Today.AddDays(-i).AddHours(9))
         Next
         Dim states = Function() String.Join(",", {scaduto, giorni, esaurito, rientra, pochi}.Select(Function(i) Stato("Link_UserAbb", i)))
-        RunUntilTrue("aggiornaAbb")
-        Until(Function() states() = "0,0,3,1,1", "states: " & states())
-        RunUntilTrue("aggiornaAbb")
-        Assert.Equal(1L, CLng(Scalar("SELECT COUNT(*) FROM LogsScadenze WHERE idAbb = @p0", scaduto)))
-        Assert.Equal(1L, CLng(Scalar("SELECT COUNT(*) FROM LogsScadenze WHERE idAbb = @p0", giorni)))
-        Assert.Equal(0L, CLng(Scalar("SELECT COUNT(*) FROM LogsScadenze WHERE idAbb IN (@p0, @p1, @p2)", esaurito, rientra, pochi)))
-        Dim listed = Ui(Function() Ids(MainForm.listAbbScadenza))
-        Assert.Contains(CStr(q), listed)
-        Assert.Contains(CStr(r), listed)
-        Assert.DoesNotContain(CStr(p), listed)
+        MainForm.forzaRefresh_Abb = True
+        Until(Function() states() = "0,0,3,1,1", "subscription states")
+        Until(Function() Names(Function() MainForm.listAbbScadenza).Contains($",{r}:"), "expiring list")
+        Dim listed = Names(Function() MainForm.listAbbScadenza)
+        Assert.Contains($",{q}:", listed)
+        Assert.DoesNotContain($",{p}:", listed)
+        Dim marker = NewAbb(p, "X5 Ieri", Today.AddDays(-9), Today.AddDays(-1))
+        MainForm.forzaRefresh_Abb = True
+        Until(Function() Stato("Link_UserAbb", marker) = 0, "second pass")
+        Assert.Equal("1,1,0,0,0", String.Join(",", {scaduto, giorni, esaurito, rientra, pochi}.Select(Function(i) Scalar("SELECT COUNT(*) FROM LogsScadenze WHERE idAbb = @p0", i))))
     End Sub
 
     <Fact>
@@ -325,15 +321,12 @@ Public Class AccessesTests
             Ins("INSERT INTO Certificati(idUser,Descrizione,DataPresentazione,DataScadenza,Note) VALUES(@p0,'Non agonistico',@p1,@p2,'')", c(i), Today.AddYears(-1), fine(i))
             Ins("INSERT INTO Iscrizioni(idUser,DataInizio,DataFine,Importo,Stato) VALUES(@p0,@p1,@p2,0,1)", c(i), Today.AddYears(-1), fine(i))
         Next
-        RunUntilTrue("aggiornaAbb")
-        Assert.True(CBool(Ui(Function() Run("aggiornaCert"))))
-        For Each l In {1, 2}
-            Dim colours = Ui(Function()
-                                 Dim lv = If(l = 1, MainForm.listCertScadenza, MainForm.listUserScad)
-                                 Return c.Select(Function(id) If(lv.Items.ContainsKey(CStr(id)), lv.Items(CStr(id)).ForeColor.Name, "-")).ToList
-                             End Function)
-            Assert.Equal({"Crimson", "Crimson", "SaddleBrown", "-"}, colours)
-        Next
+        Dim expected = $"{c(0)}:Crimson,{c(1)}:Crimson,{c(2)}:SaddleBrown"
+        Dim mine = Function(l As Func(Of ListView)) String.Join(",", Names(l).Split(","c).Where(Function(x) c.Any(Function(id) x.StartsWith(id & ":"))).OrderBy(Function(x) CInt(x.Split(":"c)(0))))
+        MainForm.forzaRefresh_Cert = True
+        MainForm.forzaRefresh_Abb = True
+        Until(Function() mine(Function() MainForm.listCertScadenza) = expected, "certificate list")
+        Until(Function() mine(Function() MainForm.listUserScad) = expected, "enrolment list")
         Ui(Sub()
                MainForm.listCertScadenza.Items(CStr(c(1))).Selected = True
                GetType(frmMain).GetMethod("Utenti_MouseClick", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(MainForm, {MainForm.listCertScadenza, New MouseEventArgs(MouseButtons.Left, 1, 5, 5, 0)})

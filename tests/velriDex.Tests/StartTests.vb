@@ -248,30 +248,25 @@ Public Class StartTests
         Dim kept = Path.Combine(Root, "s6_today.sqlite")
         File.Move(todays, kept)
         Dim d = Function(m As Integer, dd As Integer) Format(Today.AddMonths(m).AddDays(dd), "yyyyMMdd")
-        Dim gone = {"dbWellness_" & d(-2, -1) & ".sqlite", "dbWellness_" & d(-3, 0) & ".mdb"}
-        Dim stay = {"dbWellness_" & d(-2, 0) & ".sqlite", "dbWellness_20251399.sqlite", "dbWellness_" & d(-3, 0) & ".txt", "copia_" & d(-3, 0) & ".sqlite"}
-        Dim tmpGone = {"r12.pdf", "scheda.pdf", "graph1.png", "x.bkw"}
-        Dim tmpStay = {"ricevuta.png", "keep.pdf"}
+        Dim gone = {bk & "dbWellness_" & d(-2, -1) & ".sqlite", bk & "dbWellness_" & d(-3, 0) & ".mdb", tmp & "r12.pdf", tmp & "scheda.pdf", tmp & "graph1.png", tmp & "x.bkw"}
+        Dim stay = {bk & "dbWellness_" & d(-2, 0) & ".sqlite", bk & "dbWellness_20251399.sqlite", bk & "dbWellness_" & d(-3, 0) & ".txt", bk & "copia_" & d(-3, 0) & ".sqlite", tmp & "ricevuta.png", tmp & "keep.pdf"}
         Try
             File.WriteAllText(todays, "first copy of the day")
-            For Each n In gone.Concat(stay)
-                File.WriteAllText(bk & n, "old")
-            Next
-            For Each n In tmpGone.Concat(tmpStay)
-                File.WriteAllText(tmp & n, "x")
+            For Each p In gone.Concat(stay)
+                File.WriteAllText(p, "old")
             Next
             TakeMessages()
             Assert.False(InizializzaDbSteps())
             Assert.DoesNotContain("Impossibile", TakeMessages())
             Assert.Equal("first copy of the day", File.ReadAllText(todays))
-            Assert.Equal(stay.Concat(tmpStay), stay.Select(Function(n) bk & n).Concat(tmpStay.Select(Function(n) tmp & n)).Where(Function(p) File.Exists(p)).Select(Function(p) Path.GetFileName(p)))
-            Assert.Empty(gone.Select(Function(n) bk & n).Concat(tmpGone.Select(Function(n) tmp & n)).Where(Function(p) File.Exists(p)))
+            Assert.Equal(stay, stay.Where(Function(p) File.Exists(p)))
+            Assert.Empty(gone.Where(Function(p) File.Exists(p)))
 
             File.Delete(todays)
             Assert.False(InizializzaDbSteps())
             Assert.True(DoesTableExist("LogsScadenze", APP.Database.GetConnectionString(todays)))
         Finally
-            For Each p In stay.Select(Function(n) bk & n).Concat(tmpStay.Select(Function(n) tmp & n))
+            For Each p In stay
                 File.Delete(p)
             Next
             File.Delete(todays)
@@ -289,13 +284,11 @@ Public Class StartTests
         Return p
     End Function
 
-    ' Selects a listed backup in frmRestore and clicks "Ripristina" (queued, so its message boxes get answered).
+    ' Selects a listed backup in frmRestore and clicks "Ripristina".
     Private Shared Sub PickAndRestore(f As Form, name As String)
-        f.BeginInvoke(New MethodInvoker(Sub()
-                                            Dim lb = Ctl(Of ListBox)(f, "listDB")
-                                            lb.SelectedIndex = Enumerable.Range(0, lb.Items.Count).First(Function(i) lb.Items(i).ToString.EndsWith(name))
-                                            Click(f, "restore_Click")
-                                        End Sub))
+        Dim lb = Ctl(Of ListBox)(f, "listDB")
+        lb.SelectedIndex = Enumerable.Range(0, lb.Items.Count).First(Function(i) lb.Items(i).ToString.EndsWith(name))
+        Click(f, "restore_Click")
     End Sub
 
     <Fact>
@@ -307,7 +300,7 @@ Public Class StartTests
         Try
             Answers.Enqueue("Yes")
             Answers.Enqueue("Yes")
-            OnForm("frmRestore") = Sub(f) PickAndRestore(f, "s7copy.sqlite")
+            OnForm("frmRestore") = Sub(f) f.BeginInvoke(New MethodInvoker(Sub() PickAndRestore(f, "s7copy.sqlite")))
             OnDb(db, Sub() Assert.False(Ui(Function() Inizializza())))
             Assert.True(RIAVVIA)
             Dim msg = TakeMessages()
@@ -338,13 +331,7 @@ Public Class StartTests
                            r.Show()
                            Return r
                        End Function)
-            Dim restore = Sub(name As String)
-                              Ui(Sub()
-                                     Dim lb = Ctl(Of ListBox)(f, "listDB")
-                                     lb.SelectedIndex = Enumerable.Range(0, lb.Items.Count).First(Function(i) lb.Items(i).ToString.EndsWith(name))
-                                     Click(f, "restore_Click")
-                                 End Sub)
-                          End Sub
+            Dim restore = Sub(name As String) Ui(Sub() PickAndRestore(f, name))
             restore("s7bad.sqlite")
             Assert.Equal("Il file selezionato non è compatibile con lanneVex Wellness", TakeMessages())
             restore("s7good.sqlite")
@@ -363,6 +350,8 @@ Public Class StartTests
         End Try
     End Sub
 
+    ' import_from_mdb can't run under Mono (an OleDbConnection throws "OleDb is not implemented" and its finalizer
+    ' then ends the process): its steps after the Jet reads, on a table read the same way from SQLite.
     <Fact>
     Public Sub S8_MdbImportRebuildsEachTableWithSQLiteTableCreator()
         Using legacy As New SQLiteConnection("Data Source=:memory:"), cn As New SQLiteConnection(APP.Database.GetConnectionString(App_Database.dbmode.memory))
