@@ -199,6 +199,8 @@ Module mdlComune
                 ' dlg.DialogResult from the worker is what closes the dialog. The thread copies
                 ' the UI culture so parsing and formatting during import match the main thread.
                 Dim ThCrea As New Threading.Thread(New Threading.ThreadStart(Sub()
+                                                                                 ' ShowDialog resets a DialogResult set before it opens: let it open first.
+                                                                                 Threading.Thread.Sleep(250)
                                                                                  Dim mdbFile As String = String.Format("{0}dbWellness.mdb", Folder.App)
                                                                                  ' A legacy dbWellness.mdb in the application folder
                                                                                  ' is imported and then deleted. Without it, the
