@@ -271,7 +271,7 @@ Partial Public Class frmMain
         Dim AggiornaFailMax As Integer = 5
         Dim n As Integer
         While Not CHIUDI
-            If aggiornaOggi() Then
+            If Invoke(New Func(Of Boolean)(AddressOf aggiornaOggi)) Then
                 AggiornaFailCounter = 0
             Else
                 AggiornaFailCounter += 1
@@ -329,7 +329,7 @@ Partial Public Class frmMain
         Dim AggiornaFailMax As Integer = 5
         Dim n As Integer
         While Not CHIUDI
-            If aggiornaAbb() Then
+            If Invoke(New Func(Of Boolean)(AddressOf aggiornaAbb)) Then
                 AggiornaFailCounter = 0
             Else
                 AggiornaFailCounter += 1
@@ -357,7 +357,7 @@ Partial Public Class frmMain
         Dim AggiornaFailMax As Integer = 5
         Dim n As Integer
         While Not CHIUDI
-            If aggiornaCert() Then
+            If Invoke(New Func(Of Boolean)(AddressOf aggiornaCert)) Then
                 AggiornaFailCounter = 0
             Else
                 AggiornaFailCounter += 1

@@ -271,7 +271,7 @@ Public Class frmPopUp
             Try
                 ' The Visible check stops an already hidden form from fading again on every tick.
                 If delayClose <= 250 AndAlso Me.Visible Then
-                    pFoto.Image = Nothing
+                    Me.Invoke(Sub() pFoto.Image = Nothing)
                     ' &H90000 is AW_HIDE combined with AW_BLEND, a 250 ms fade-out.
                     AnimateWindow(Me.Handle, 250, &H90000)
 
