@@ -300,7 +300,7 @@ Partial Public Class frmMain
         Dim AggiornaFailMax As Integer = 5
         Dim n As Integer
         While Not CHIUDI
-            If aggiornaPag() Then
+            If Invoke(New Func(Of Boolean)(AddressOf aggiornaPag)) Then
                 AggiornaFailCounter = 0
             Else
                 AggiornaFailCounter += 1

@@ -65,7 +65,6 @@ Public Class AccessesTests
         Until(Function() CLng(Scalar("SELECT COUNT(*) FROM tmpAccessi WHERE ID IN (" & String.Join(",", ids) & ")")) = 0, "tmpAccessi not processed")
     End Sub
 
-    ' Opens a dialog through a handler; fill acts on it once it shows and must close it.
     ' Opens a form with open(); fill acts on it from its own message loop once it shows (so the
     ' message boxes it raises are answered), and closes it if left open.
     Private Shared Sub Dialog(formType As String, open As Action, fill As Action(Of Form))
@@ -87,7 +86,7 @@ Public Class AccessesTests
 
     Private Shared Sub Pick(c As ComboBox, value As Integer)
         For i = 0 To c.Items.Count - 1
-            If CInt(CallByName(c.Items(i), "value", CallType.Get)) = value Then c.SelectedIndex = i : Return
+            If CType(c.Items(i), comboElement).value = value Then c.SelectedIndex = i : Return
         Next
         Throw New Exception("no item " & value & " in " & c.Name)
     End Sub
