@@ -261,7 +261,7 @@ Public Class frmAccessi
                     For a As Integer = 0 To listAccessi.SelectedItems.Count - 1
                         Dim selItem As ia_accesso = listAccessi.SelectedItems(a).Tag
                         selItem.delete(cn, True)
-                        Dim strLog As String = "Eliminato accesso n." & selItem.idUser & " per iscritto n." & selItem.idAbb
+                        Dim strLog As String = "Eliminato accesso n." & selItem.id & " per iscritto n." & selItem.idUser
                         ScriviLog(strLog, cn)
                     Next
                     popolaAccessi(nUser)

@@ -170,16 +170,13 @@ Public Class frmChart
 
             For Each dr As DataRow In dt.Rows
 
-                ' Only rows with MaxIngressi above zero are counted.
-                If dr(1) > 0 Then
-                    ' A Nothing result is taken as no expiry logged for this subscription before
-                    ' the day starts, so it is still active.
-                    Dim qScadOK As String = String.Format("SELECT ID FROM LogsScadenze WHERE idAbb = {0} AND DataOra < @dDa", dr(0).ToString)
-                    ' This runs one extra query per candidate row per day, so the cost grows with
-                    ' days times active subscriptions.
-                    Dim ritScadOk As Object = LeggiQueryScalar(qScadOK, cn, dDa.Value.AddDays(i).Date)
-                    If (ritScadOk Is Nothing) Then iStA += 1
-                End If
+                ' A Nothing result is taken as no expiry logged for this subscription before
+                ' the day starts, so it is still active.
+                Dim qScadOK As String = String.Format("SELECT ID FROM LogsScadenze WHERE idAbb = {0} AND DataOra < @dDa", dr(0).ToString)
+                ' This runs one extra query per candidate row per day, so the cost grows with
+                ' days times active subscriptions.
+                Dim ritScadOk As Object = LeggiQueryScalar(qScadOK, cn, dDa.Value.AddDays(i).Date)
+                If (ritScadOk Is Nothing) Then iStA += 1
 
             Next
 

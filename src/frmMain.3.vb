@@ -675,12 +675,12 @@ Partial Public Class frmMain
                     If rd.sync = 0 Then
                         lTermStato.Text = "NON INIZIALIZZATO"
                         lTermStato.ForeColor = Color.DarkOrange
-                        If BackupFP.Visible Then BackupFP.Enabled = False
+                        BackupFP.Enabled = False
                         TermLock.Enabled = False
                     Else
                         lTermStato.Text = "INIZIALIZZATO CORRETTAMENTE"
                         lTermStato.ForeColor = Color.DarkGreen
-                        If BackupFP.Visible Then BackupFP.Enabled = True
+                        BackupFP.Enabled = True
                         TermLock.Enabled = True
                     End If
 

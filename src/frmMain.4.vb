@@ -188,6 +188,7 @@ Partial Public Class frmMain
 
         ' The selected member is shown again only if there is one and the list is not empty.
         If Not SEL_Utente Is Nothing And listUtenti.Items.Count > 0 Then
+            SEL_Utente = New ia_user(SEL_Utente.id)
             popolaGroupUtente(SEL_Utente)
         End If
 

@@ -193,7 +193,7 @@ Public Class frmNuovoAccesso
                     If accesso.delete(cn, False) Then
                         ' Resets the subscription the entry was loaded with.
                         accesso.reset_abb_state(cn, startAbb)
-                        ScriviLog("Eliminato accesso n." & accesso.idUser & " per iscritto n." & accesso.idAbb, cn)
+                        ScriviLog("Eliminato accesso n." & accesso.id & " per iscritto n." & accesso.idUser, cn)
                     End If
                 End Using
                 frmMain.forzaRefresh_Oggi = True

@@ -173,7 +173,15 @@ Public Class AccessesTests
                    Answers.Enqueue("Yes")
                    Click(h, "EliminaToolStripMenuItem_Click")
                    Assert.Equal({CStr(mattina)}, Ids(h.listAccessi))
+                   h.listAccessi.Items(CStr(mattina)).Selected = True
+                   Dialog("frmNuovoAccesso", Sub() Click(h, "ModificaToolStripMenuItem_Click"),
+                          Sub(g)
+                              Answers.Enqueue("Yes")
+                              Click(g, "Canc_Click")
+                          End Sub)
+                   Assert.Empty(h.listAccessi.Items)
                End Sub)
+        Assert.True(Logged($"Eliminato accesso n.{sera} per iscritto n.{u}") AndAlso Logged($"Eliminato accesso n.{mattina} per iscritto n.{u}"))
         Assert.Equal(a2, CInt(Scalar("SELECT idAbb FROM Accessi WHERE ID = @p0", mattina)))
         Assert.Equal(2, Stato("Accessi", sera))
         Assert.Equal(1, Stato("Accessi", vecchio))

@@ -180,6 +180,8 @@ Public Class MembersTests
            End Sub)
         Assert.Contains("La tessera inserita è già in uso da:", TakeMessages())
         Assert.Equal(card, Scalar("SELECT Card FROM Utenti WHERE ID = @p0", id).ToString)
+        Ui(Sub() Click(MainForm, "UserAnnulla_Click"))
+        Assert.Equal({card, card}, Ui(Function() {MainForm.txUserCard.Text, MainForm.SEL_Utente.card}))
     End Sub
 
     <Fact>

@@ -421,6 +421,7 @@ Public Class ReadersTests
         WriteReader("r8", "127.0.0.81")
         Dim id = NewReader("R8 i955", 6, "127.0.0.81", g(1))
         Pick(id)
+        Assert.False(Ui(Function() MainForm.BackupFP.Enabled))
         ' TermSync runs InitTerm on a thread of its own and waits for it: the pin box is answered on that thread.
         MainForm.BeginInvoke(New MethodInvoker(Sub() Click(MainForm, "TermSync_Click")))
         Dim box As Form = Nothing
@@ -463,6 +464,9 @@ Public Class ReadersTests
         Assert.Equal("NON INIZIALIZZATO", Ui(Function() MainForm.lTermStato.Text))
         Assert.False(Ui(Function() MainForm.TermLock.Enabled OrElse MainForm.BackupFP.Enabled))
         Assert.Equal(4, Icon(id))
+        Query("UPDATE Lettori SET Sync = 2 WHERE ID = @p0", id)
+        Pick(id)
+        Assert.True(Ui(Function() MainForm.BackupFP.Enabled))
     End Sub
 
     <Fact>
