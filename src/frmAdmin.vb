@@ -118,6 +118,8 @@ Public Class frmAdmin
             If ScriviQuery("UPDATE Settings SET Val1 = '" & app_sette & "', Val2 = '" & pwd & "', Val3 = '" & pwds_sette & "' WHERE Cod = 9", cn) Then
                 APP.Settings.Load(cn)
                 frmMain.leggiSet_AdmPanel()
+                APP.Database.autoDump = ckBackup.Checked
+                APP.Database.Save()
             Else
                 Exit Sub
             End If

@@ -636,7 +636,7 @@ Partial Public Class frmMain
         If Not CModule.tsglobal.logger Is Nothing Then CModule.tsglobal.logger.CloseExecuted = True
 
         If Not IsNothing(thCheckAll) AndAlso thCheckAll.IsAlive Then Thread.Sleep(500)
-        If RIAVVIA AndAlso Not APP.Debug Then Application.Restart()
+        If RIAVVIA AndAlso Not APP.Debug Then RIAVVIA = False : Application.Restart()
     End Sub
 
     Private Sub MostraIscritti_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles MostraIscritti.Click

@@ -54,6 +54,7 @@ Partial Public Class frmMain
 
         If Not Inizializza() Then
             Me.Close()
+            Return
         End If
 
         Dim tmp_versione As Integer = APP.GetVersion(True)

@@ -209,6 +209,7 @@ Module mdlComune
                                                                                      If Not APP.Database.import_from_mdb(New FileInfo(mdbFile)) Then
                                                                                          If File.Exists(APP.Database.Path) Then File.Delete(APP.Database.Path)
                                                                                          dlg.DialogResult = DialogResult.Cancel
+                                                                                         Exit Sub
                                                                                      End If
                                                                                      File.Delete(mdbFile)
                                                                                  Else
@@ -265,7 +266,7 @@ Module mdlComune
                 'backup database
                 '''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''
 
-                If mdlClass.startupBackup Then
+                If APP.Database.autoDump Then
                     ' The yyyyMMdd part of this name is what the pruning loop below parses.
                     ' Changing the format or the prefix length stops old copies from being
                     ' deleted.
@@ -279,7 +280,7 @@ Module mdlComune
 
                 frmMain.Cursor = Cursors.Default
 
-                Dim backupDir As New IO.DirectoryInfo(Folder.Backup)
+                Dim backupDir As New IO.DirectoryInfo(APP.Database.dumpPath)
 
                 Dim backupExt As New List(Of String)
                 backupExt.AddRange(New String() {".mdb", ".sqlite"})

@@ -242,7 +242,7 @@ Public Class StartTests
 
     <Fact>
     Public Sub S6_StartupBackupOncePerDayAndOldCopiesPruned()
-        Dim bk = Folder.Backup, tmp = Folder.Tmp
+        Dim bk = Folder.Backup, tmp = Folder.Tmp, dump = APP.Database.dumpPath
         Dim todays = APP.Database.dumpPath & "dbWellness_" & Format(Now, "yyyyMMdd") & ".sqlite"
         Assert.True(DoesTableExist("Updates", APP.Database.GetConnectionString(todays)))
         Dim kept = Path.Combine(Root, "s6_today.sqlite")
@@ -265,7 +265,18 @@ Public Class StartTests
             File.Delete(todays)
             Assert.False(InizializzaDbSteps())
             Assert.True(DoesTableExist("LogsScadenze", APP.Database.GetConnectionString(todays)))
+
+            ' A chosen backup folder is pruned too; with the daily copy switched off none is made there.
+            Dim own = Path.Combine(Root, "s6own") & Path.DirectorySeparatorChar
+            Directory.CreateDirectory(own)
+            File.WriteAllText(own & "dbWellness_" & d(-3, 0) & ".sqlite", "old")
+            APP.Database.dumpPath = own : APP.Database.autoDump = False
+            APP.Database.Save()
+            Assert.False(InizializzaDbSteps())
+            Assert.Empty(Directory.GetFiles(own))
         Finally
+            APP.Database.dumpPath = dump : APP.Database.autoDump = True
+            APP.Database.Save()
             For Each p In stay
                 File.Delete(p)
             Next
@@ -282,6 +293,49 @@ Public Class StartTests
                     Query("INSERT INTO Strutture (Descrizione) VALUES (@p0)", struttura)
                 End Sub)
         Return p
+    End Function
+
+    ' Starts the program's exe as the README does, on its own data, device and registry folders under Root.
+    Private Shared Function Exe(name As String) As Process
+        Dim si As New ProcessStartInfo("mono", $"""{GetType(frmMain).Assembly.Location}""") With {.UseShellExecute = False, .RedirectStandardOutput = True}
+        si.EnvironmentVariables("VELRIDEX_DATA") = Path.Combine(Root, name, "data") & Path.DirectorySeparatorChar
+        si.EnvironmentVariables("VELRIDEX_DEVICES") = Path.Combine(Root, name, "devices")
+        si.EnvironmentVariables("MONO_REGISTRY_PATH") = Path.Combine(Root, name, "registry")
+        Return Process.Start(si)
+    End Function
+
+    ' Ends every process started on that folder, a restarted one too.
+    Private Shared Sub EndExe(name As String)
+        Dim mark = "VELRIDEX_DATA=" & Path.Combine(Root, name, "data")
+        For Each p In Process.GetProcesses()
+            Try
+                If File.ReadAllText($"/proc/{p.Id}/environ").Contains(mark) Then p.Kill()
+            Catch
+            End Try
+        Next
+    End Sub
+
+    ' Runs xdotool on the test run's display and returns what it prints.
+    Private Shared Function XDo(args As String) As String
+        Using p = Process.Start(New ProcessStartInfo("xdotool", args) With {.UseShellExecute = False, .RedirectStandardOutput = True})
+            Dim s = p.StandardOutput.ReadToEnd
+            p.WaitForExit()
+            Return s.Trim
+        End Using
+    End Function
+
+    ' Waits for a window whose title contains the text and returns its id.
+    Private Shared Function Win(title As String) As String
+        Dim limit = Now.AddSeconds(60)
+        Do
+            Dim w = XDo($"search --name ""{title}""").Split({vbLf}, StringSplitOptions.RemoveEmptyEntries).FirstOrDefault
+            If w IsNot Nothing Then
+                Threading.Thread.Sleep(1000)
+                Return w
+            End If
+            If Now > limit Then Throw New TimeoutException("no window " & title)
+            Threading.Thread.Sleep(500)
+        Loop
     End Function
 
     ' Selects a listed backup in frmRestore and clicks "Ripristina".
@@ -316,6 +370,38 @@ Public Class StartTests
             Answers.Clear()
             File.Delete(bk)
             File.Delete(Folder.Tmp & "restore.sqlite")
+        End Try
+
+        ' The same from the exe: refused, the start stops at the offer and does not go on to the unreadable file;
+        ' chosen, one restart swaps the copy in.
+        Dim data = Path.Combine(Root, "s7exe", "data") & Path.DirectorySeparatorChar
+        Directory.CreateDirectory(data & "backup")
+        File.Move(Backup("s7exe.sqlite", "Palestra S7 exe"), data & "backup" & Path.DirectorySeparatorChar & "dbWellness_20260101.sqlite")
+        File.WriteAllText(data & "dbWellness.sqlite", "not a database")
+        Try
+            Dim start = Exe("s7exe")
+            XDo($"windowfocus --sync {Win("Database non leggibile")} key Tab Return")
+            Assert.True(start.WaitForExit(60000), "the refused start went on")
+            Assert.DoesNotContain("file is not a database", start.StandardOutput.ReadToEnd)
+            start = Exe("s7exe")
+            XDo($"windowfocus --sync {Win("Database non leggibile")} key Return")
+            Dim list = Win("Selezionare un salvataggio")
+            XDo($"mousemove --window {list} 60 14 click 1")
+            Threading.Thread.Sleep(1000)
+            XDo($"mousemove --window {list} 350 277 click 1")
+            XDo($"windowfocus --sync {Win("Attenzione")} key Return")
+            Assert.True(start.WaitForExit(60000), "the start went on after the restore")
+            Dim limit = Now.AddSeconds(60)
+            Do While File.Exists(data & "tmp" & Path.DirectorySeparatorChar & "restore.sqlite")
+                Assert.True(Now < limit, "the chosen copy was not swapped in")
+                Threading.Thread.Sleep(500)
+            Loop
+            Using cn As New SQLiteConnection(APP.Database.GetConnectionString(data & "dbWellness.sqlite")), c As New SQLiteCommand("SELECT Descrizione FROM Strutture", cn)
+                cn.Open()
+                Assert.Equal("Palestra S7 exe", c.ExecuteScalar())
+            End Using
+        Finally
+            EndExe("s7exe")
         End Try
     End Sub
 
@@ -383,5 +469,17 @@ Public Class StartTests
             End Using
             Assert.Throws(Of SQLiteException)(Sub() Call New SQLiteCommand("INSERT INTO Utenti (Stato) VALUES (1)", cn).ExecuteNonQuery())
         End Using
+
+        ' From the exe on a new data folder holding a legacy dbWellness.mdb: the import fails here, the start stops
+        ' and the .mdb stays.
+        Dim data = Path.Combine(Root, "s8exe", "data") & Path.DirectorySeparatorChar
+        Directory.CreateDirectory(data)
+        File.WriteAllText(data & "dbWellness.mdb", "legacy")
+        Try
+            Assert.True(Exe("s8exe").WaitForExit(60000), "the start went on")
+        Finally
+            EndExe("s8exe")
+        End Try
+        Assert.Equal({True, False}, {File.Exists(data & "dbWellness.mdb"), File.Exists(data & "dbWellness.sqlite")})
     End Sub
 End Class
