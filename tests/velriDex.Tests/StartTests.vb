@@ -324,11 +324,11 @@ Public Class StartTests
         End Using
     End Function
 
-    ' Waits for a window whose title contains the text and returns its id.
+    ' Waits for a shown window whose title starts with the text (a regular expression) and returns its id.
     Private Shared Function Win(title As String) As String
         Dim limit = Now.AddSeconds(60)
         Do
-            Dim w = XDo($"search --name ""{title}""").Split({vbLf}, StringSplitOptions.RemoveEmptyEntries).FirstOrDefault
+            Dim w = XDo($"search --onlyvisible --name ""^{title}""").Split({vbLf}, StringSplitOptions.RemoveEmptyEntries).FirstOrDefault
             If w IsNot Nothing Then
                 Threading.Thread.Sleep(1000)
                 Return w
@@ -389,7 +389,7 @@ Public Class StartTests
             XDo($"mousemove --window {list} 60 14 click 1")
             Threading.Thread.Sleep(1000)
             XDo($"mousemove --window {list} 350 277 click 1")
-            XDo($"windowfocus --sync {Win("Attenzione")} key Return")
+            XDo($"windowfocus --sync {Win("Attenzione!$")} key Return")
             Assert.True(start.WaitForExit(60000), "the start went on after the restore")
             Dim limit = Now.AddSeconds(60)
             Do While File.Exists(data & "tmp" & Path.DirectorySeparatorChar & "restore.sqlite")
