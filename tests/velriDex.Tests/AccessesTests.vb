@@ -7,10 +7,6 @@ Public Class AccessesTests
     Public Sub New(f As AppFixture)
     End Sub
 
-    Private Shared Function Ins(sql As String, ParamArray a() As Object) As Integer
-        Return CInt(Scalar(sql & "; SELECT last_insert_rowid()", a))
-    End Function
-
     Private Shared Function NewUser(cognome As String, Optional nome As String = "Mario") As Integer
         Return Ins("INSERT INTO Utenti(Cognome,Nome,Nascita,Sesso,Stato) VALUES(@p0,@p1,@p2,'M',1)", cognome, nome, New Date(1990, 5, 1))
     End Function
@@ -45,14 +41,6 @@ Public Class AccessesTests
     Private Shared Function Acc(user As Integer, abb As Integer, quando As Date, Optional term As Integer = 0) As Integer
         Return Ins("INSERT INTO Accessi(idUser,idAbb,DataOra,idTerm) VALUES(@p0,@p1,@p2,@p3)", user, abb, quando, term)
     End Function
-
-    Private Shared Sub Until(cond As Func(Of Boolean), what As String, Optional seconds As Integer = 15)
-        Dim limit = Now.AddSeconds(seconds)
-        Do Until cond()
-            If Now > limit Then Throw New TimeoutException(what)
-            Thread.Sleep(100)
-        Loop
-    End Sub
 
     ' Reader records as the download leaves them in tmpAccessi; the monitoring thread turns them
     ' into accesses when forzaRefresh_Accessi is raised, as after a download.

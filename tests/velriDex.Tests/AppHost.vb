@@ -124,6 +124,20 @@ Public Module AppHost
         Return If(dt.Rows.Count = 0, Nothing, dt.Rows(0)(0))
     End Function
 
+    ' Inserts a row and returns its ID.
+    Public Function Ins(sql As String, ParamArray args() As Object) As Integer
+        Return CInt(Scalar(sql & "; SELECT last_insert_rowid()", args))
+    End Function
+
+    ' Waits until cond holds; past the time it throws with what.
+    Public Sub Until(cond As Func(Of Boolean), what As String, Optional seconds As Integer = 15)
+        Dim limit = Now.AddSeconds(seconds)
+        Do Until cond()
+            If Now > limit Then Throw New TimeoutException(what)
+            Thread.Sleep(100)
+        Loop
+    End Sub
+
     ' Calls a Private/Friend handler of a form by name (as a click on its control would).
     Public Sub Click(target As Object, handler As String)
         target.GetType.GetMethod(handler, BindingFlags.Instance Or BindingFlags.NonPublic Or BindingFlags.Public).Invoke(target, {target, EventArgs.Empty})

@@ -20,10 +20,6 @@ Public Class MemberItemsTests
         TakeMessages()
     End Sub
 
-    Private Shared Function Ins(sql As String, ParamArray args() As Object) As Integer
-        Return CInt(Scalar(sql & "; SELECT last_insert_rowid()", args))
-    End Function
-
     Private Shared Function D(days As Integer) As Date
         Return Today.AddDays(days)
     End Function

@@ -27,10 +27,6 @@ Public Class ReadersTests
         File.AppendAllText(Path.Combine(Dev, $"reader_{name}.feed"), line & vbLf)
     End Sub
 
-    Private Shared Function Ins(sql As String, ParamArray args() As Object) As Integer
-        Return CInt(Scalar(sql & "; SELECT last_insert_rowid()", args))
-    End Function
-
     ' A member with an active subscription (time zone tz) on a discipline of its own; returns {user, discipline}.
     Private Shared Function Member(name As String, card As String, psw As String, Optional tz As Integer = 2) As Integer()
         Dim d = Ins("INSERT INTO Discipline (Descrizione, Ico) VALUES (@p0, 0)", "D " & name)

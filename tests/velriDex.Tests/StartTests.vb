@@ -326,16 +326,13 @@ Public Class StartTests
 
     ' Waits for a shown window whose title starts with the text (a regular expression) and returns its id.
     Private Shared Function Win(title As String) As String
-        Dim limit = Now.AddSeconds(60)
-        Do
-            Dim w = XDo($"search --onlyvisible --name ""^{title}""").Split({vbLf}, StringSplitOptions.RemoveEmptyEntries).FirstOrDefault
-            If w IsNot Nothing Then
-                Threading.Thread.Sleep(1000)
-                Return w
-            End If
-            If Now > limit Then Throw New TimeoutException("no window " & title)
-            Threading.Thread.Sleep(500)
-        Loop
+        Dim w As String = Nothing
+        Until(Function()
+                  w = XDo($"search --onlyvisible --name ""^{title}""").Split({vbLf}, StringSplitOptions.RemoveEmptyEntries).FirstOrDefault
+                  Return w IsNot Nothing
+              End Function, "no window " & title, 60)
+        Threading.Thread.Sleep(1000)
+        Return w
     End Function
 
     ' Selects a listed backup in frmRestore and clicks "Ripristina".
@@ -391,11 +388,7 @@ Public Class StartTests
             XDo($"mousemove --window {list} 350 277 click 1")
             XDo($"windowfocus --sync {Win("Attenzione!$")} key Return")
             Assert.True(start.WaitForExit(60000), "the start went on after the restore")
-            Dim limit = Now.AddSeconds(60)
-            Do While File.Exists(data & "tmp" & Path.DirectorySeparatorChar & "restore.sqlite")
-                Assert.True(Now < limit, "the chosen copy was not swapped in")
-                Threading.Thread.Sleep(500)
-            Loop
+            Until(Function() Not File.Exists(data & "tmp" & Path.DirectorySeparatorChar & "restore.sqlite"), "the chosen copy was not swapped in", 60)
             Using cn As New SQLiteConnection(APP.Database.GetConnectionString(data & "dbWellness.sqlite")), c As New SQLiteCommand("SELECT Descrizione FROM Strutture", cn)
                 cn.Open()
                 Assert.Equal("Palestra S7 exe", c.ExecuteScalar())
