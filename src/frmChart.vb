@@ -163,10 +163,10 @@ Public Class frmChart
         For i As Long = 0 To DateDiff(DateInterval.Day, dDa.Value, dA.Value)
             Dim iStA As Integer = 0
 
-            ' A subscription counts as active only if it covers the whole day, from day start to
-            ' day end.
-            Dim qSel As String = "SELECT ID, MaxIngressi FROM Link_UserAbb WHERE Stato < 2 AND DataInizio <= @dDa AND DataFine >= @dA"
-            Dim dt As DataTable = FillFromDA(qSel, cn, dDa.Value.AddDays(i).Date, dDa.Value.AddDays(i).Date.AddHours(23).AddMinutes(59).AddSeconds(59))
+            ' A subscription counts as active only if it covers the whole day: it starts by the day's
+            ' start and is valid through its end date (stored as that day at 00:00:00).
+            Dim qSel As String = "SELECT ID, MaxIngressi FROM Link_UserAbb WHERE Stato < 2 AND DataInizio <= @dDa AND DataFine >= @dDa"
+            Dim dt As DataTable = FillFromDA(qSel, cn, dDa.Value.AddDays(i).Date)
 
             For Each dr As DataRow In dt.Rows
 
