@@ -238,7 +238,7 @@ Public Class AccessesTests
         Assert.Equal(0L, CLng(Scalar("SELECT COUNT(*) FROM Accessi_multiAbb WHERE idLog = @p0", acc.Rows(1)("ID"))))
         Dim dbg = Query("SELECT idUser, strftime('%H:%M:%S', DataOra) AS h FROM dbgAccessi WHERE idTerm = @p0 ORDER BY DataOra", t)
         Assert.Equal({$"{u} 10:00:30", $"{v} 10:05:00"}, dbg.Rows.Cast(Of DataRow).Select(Function(r) $"{r("idUser")} {r("h")}"))
-        Assert.True(Run("aggiornaOggi"))
+        Assert.True(CBool(Run("aggiornaOggi")))
         Assert.Equal({"Lettori Mario (20:00)", "Lettori Mario (10:00)"}, Ui(Function() MainForm.listOggi.Items.Cast(Of ListViewItem).Where(Function(i) i.Name = CStr(u)).Select(Function(i) i.Text).ToList))
     End Sub
 
@@ -267,10 +267,6 @@ Public Class AccessesTests
         Assert.Equal({"11:00", "10:00"}, Query("SELECT strftime('%H:%M', DataOra) AS h FROM dbgAccessi WHERE idUser = @p0 ORDER BY ID", w).Rows.Cast(Of DataRow).Select(Function(r) CStr(r("h"))))
     End Sub
 
-    Private Shared Function Run(routine As String) As Boolean
-        Return CBool(Ui(Function() GetType(frmMain).GetMethod(routine, BindingFlags.Instance Or BindingFlags.NonPublic, Nothing, Type.EmptyTypes, Nothing).Invoke(MainForm, Nothing)))
-    End Function
-
     ' "id:colour" of a dashboard list's items.
     Private Shared Function Names(l As Func(Of ListView)) As String
         Return "," & Ui(Function() String.Join(",", l().Items.Cast(Of ListViewItem).Select(Function(i) i.Name & ":" & i.ForeColor.Name))) & ","
@@ -296,13 +292,13 @@ Public Class AccessesTests
             Acc(r, pochi, Today.AddDays(-i).AddHours(9))
         Next
         Dim states = Function() String.Join(",", {scaduto, giorni, esaurito, rientra, pochi}.Select(Function(i) Stato("Link_UserAbb", i)))
-        Assert.True(Run("aggiornaAbb"))
+        Assert.True(CBool(Run("aggiornaAbb")))
         Assert.Equal("0,0,3,1,1", states())
         Dim listed = Names(Function() MainForm.listAbbScadenza)
         Assert.Contains($",{q}:", listed)
         Assert.Contains($",{r}:", listed)
         Assert.DoesNotContain($",{p}:", listed)
-        Assert.True(Run("aggiornaAbb"))
+        Assert.True(CBool(Run("aggiornaAbb")))
         Assert.Equal("1,1,0,0,0", String.Join(",", {scaduto, giorni, esaurito, rientra, pochi}.Select(Function(i) Scalar("SELECT COUNT(*) FROM LogsScadenze WHERE idAbb = @p0", i))))
     End Sub
 
@@ -319,7 +315,7 @@ Public Class AccessesTests
         Next
         Dim expected = $"{c(0)}:Crimson,{c(1)}:Crimson,{c(2)}:SaddleBrown"
         Dim mine = Function(l As Func(Of ListView)) String.Join(",", Names(l).Split(","c).Where(Function(x) c.Any(Function(id) x.StartsWith(id & ":"))).OrderBy(Function(x) CInt(x.Split(":"c)(0))))
-        Assert.True(Run("aggiornaAbb") And Run("aggiornaCert"))
+        Assert.True(CBool(Run("aggiornaAbb")) And CBool(Run("aggiornaCert")))
         Assert.Equal(expected, mine(Function() MainForm.listCertScadenza))
         Assert.Equal(expected, mine(Function() MainForm.listUserScad))
         Ui(Sub()

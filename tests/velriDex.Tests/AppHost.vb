@@ -138,6 +138,12 @@ Public Module AppHost
         Loop
     End Sub
 
+    ' Calls a routine of the main form by name (the overload with as many parameters) on the UI thread.
+    Public Function Run(name As String, ParamArray args() As Object) As Object
+        Dim m = GetType(frmMain).GetMethods(BindingFlags.Instance Or BindingFlags.NonPublic Or BindingFlags.Public).First(Function(x) x.Name = name AndAlso x.GetParameters.Length = args.Length)
+        Return Ui(Function() m.Invoke(MainForm, args))
+    End Function
+
     ' Calls a Private/Friend handler of a form by name (as a click on its control would).
     Public Sub Click(target As Object, handler As String)
         target.GetType.GetMethod(handler, BindingFlags.Instance Or BindingFlags.NonPublic Or BindingFlags.Public).Invoke(target, {target, EventArgs.Empty})

@@ -10,11 +10,6 @@ Public Class ReadersTests
 
     Private Shared ReadOnly Dev As String = Environment.GetEnvironmentVariable("VELRIDEX_DEVICES")
 
-    Private Shared Function Run(name As String, ParamArray args() As Object) As Object
-        Dim m = GetType(frmMain).GetMethods(BindingFlags.Instance Or BindingFlags.NonPublic Or BindingFlags.Public).First(Function(x) x.Name = name AndAlso x.GetParameters.Length = args.Length)
-        Return Ui(Function() m.Invoke(MainForm, args))
-    End Function
-
     Private Shared Sub WriteReader(name As String, ip As String, Optional extra As String = "", Optional port As Integer = 5010)
         File.WriteAllText(Path.Combine(Dev, $"reader_{name}.json"), $"{{""online"": true, ""net"": {{""ip"": ""{ip}"", ""port"": {port}}}{extra}}}")
     End Sub

@@ -389,10 +389,7 @@ Public Class StartTests
             XDo($"windowfocus --sync {Win("Attenzione!$")} key Return")
             Assert.True(start.WaitForExit(60000), "the start went on after the restore")
             Until(Function() Not File.Exists(data & "tmp" & Path.DirectorySeparatorChar & "restore.sqlite"), "the chosen copy was not swapped in", 60)
-            Using cn As New SQLiteConnection(APP.Database.GetConnectionString(data & "dbWellness.sqlite")), c As New SQLiteCommand("SELECT Descrizione FROM Strutture", cn)
-                cn.Open()
-                Assert.Equal("Palestra S7 exe", c.ExecuteScalar())
-            End Using
+            OnDb(data & "dbWellness.sqlite", Sub() Assert.Equal("Palestra S7 exe", Scalar("SELECT Descrizione FROM Strutture")))
         Finally
             EndExe("s7exe")
         End Try
