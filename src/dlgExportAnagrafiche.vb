@@ -9,7 +9,7 @@ Public Class dlgExportAnagrafiche
     Private Inipath As String = String.Format("{0}\exports.ini", Folder.Report)
 
     ''' <summary>
-    ''' Stays True unless Conferma is clicked, so closing any other way gives Cancel.
+    ''' Stays True until Conferma completes the export, so closing any other way gives Cancel.
     ''' </summary>
     Private annullato As Boolean = True
 
@@ -40,13 +40,13 @@ Public Class dlgExportAnagrafiche
         Ini.Write("Utente", "Abbonamenti", CStr(StampaAbbonamenti), Inipath)
     End Sub
 
-    Private Sub Conferma_Click(sender As Object, e As System.EventArgs) Handles Conferma.Click
-        annullato = False
+    Private Async Sub Conferma_Click(sender As Object, e As System.EventArgs) Handles Conferma.Click
         StampaIscrizione = ckb_iscrizione.Checked
         StampaCertificato = ckb_certificato.Checked
         StampaAbbonamenti = ckb_abbonamenti.Checked
         SaveToIni()
 
+        Conferma.Enabled = False
         Dim tAz As Task
         tAz = Task.Run(Sub()
                            Using CN As SQLiteConnection = NewCN()
@@ -54,9 +54,16 @@ Public Class dlgExportAnagrafiche
                            End Using
                        End Sub)
 
-        ' Blocks the UI for at most 15 s. If the task is still running, OK is returned while the
-        ' PDF goes on being built. A failure within that time is rethrown as AggregateException.
-        tAz.Wait(15000)
+        ' The UI stays responsive while the PDF is built. OK is returned only once it is done;
+        ' a failure is reported and the dialog stays open.
+        Try
+            Await tAz
+        Catch ex As Exception
+            Conferma.Enabled = True
+            MessageBox.Show(ex.Message, Me.Text, MessageBoxButtons.OK, MessageBoxIcon.Error)
+            Return
+        End Try
+        annullato = False
         DialogResult = DialogResult.OK
     End Sub
 
