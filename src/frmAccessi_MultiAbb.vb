@@ -95,6 +95,7 @@ Public Class frmAccessi_MultiAbb
 
         Catch ex As Exception
             Console.WriteLine(String.Format("[FHLU093V] {0}", ex.Message))
+            MessageBox.Show(String.Format("[FHLU093V] {0}", ex.Message), Me.Text, MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
 
         lwAccessi.AddListAndDispose(tmpL)
