@@ -63,6 +63,7 @@ Public Class frmAdmin
 
         'Impostazioni DataBase
         ckBackup.Checked = APP.Database.autoDump
+        Ok.Enabled = False
         ' A stored folder that is the default or fails the read/write check falls back to the
         ' default. The fallback is only written to APP.Database here, not saved.
         If APP.Database.dumpPath = Folder.Backup Or checkFolder_RW(APP.Database.dumpPath) = False Then
@@ -164,6 +165,7 @@ Public Class frmAdmin
                     cn.Close()
                 End Using
             Catch ex As Exception
+                MessageBox.Show("Operazione fallita!", "Oops!", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
             End Try
             Me.Cursor = Cursors.Default
         End If
@@ -262,8 +264,8 @@ Public Class frmAdmin
 
     ''' <summary>
     ''' Permanently removes every row marked Stato = 2 and the rows that reference it. Child rows
-    ''' are removed before their parents. Any exception ends the sequence at that step, and the
-    ''' completion message appears either way.
+    ''' are removed before their parents. Any exception ends the sequence at that step and shows a
+    ''' failure message instead of the completion message.
     ''' </summary>
     Private Sub adm_clearAllOld_Click(sender As Object, e As EventArgs) Handles adm_clearAllOld.Click
         If MessageBox.Show(
@@ -347,6 +349,9 @@ Public Class frmAdmin
                 End Using
 
             Catch ex As Exception
+                Me.Cursor = Cursors.Default
+                MessageBox.Show("Operazione fallita!", "Oops!", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
+                Exit Sub
             End Try
             Me.Cursor = Cursors.Default
             MessageBox.Show("Operazione completata!", "..fatto!", MessageBoxButtons.OK, MessageBoxIcon.Information)
@@ -425,7 +430,7 @@ Public Class frmAdmin
         ckPwd_pag.CheckedChanged, ckPwd_strut.CheckedChanged, ckPwd_reports.CheckedChanged, ckPwd_settings.CheckedChanged,
         ckPwd_abb_new.CheckedChanged, ckPwd_abb_edit.CheckedChanged, ckPwd_abb_del.CheckedChanged,
         ckPwd_iscr_new.CheckedChanged, ckPwd_iscr_edit.CheckedChanged, ckPwd_iscr_del.CheckedChanged, ckPwd_iscr_newItems.CheckedChanged, ckPwd_iscr_editItems.CheckedChanged,
-        ckPwd_let_aziona.CheckedChanged,
+        ckPwd_let_new.CheckedChanged, ckPwd_let_edit.CheckedChanged, ckPwd_let_del.CheckedChanged, ckPwd_let_aziona.CheckedChanged,
         ckStorico.CheckedChanged, ckBackup.CheckedChanged
 
         If Not Ok.Enabled Then Ok.Enabled = True
