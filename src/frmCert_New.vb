@@ -38,6 +38,12 @@ Public Class frmCert_New
             End If
         End If
 
+        Dim oldIdUser = cert.idUser
+        Dim oldDescrizione = cert.Descrizione
+        Dim oldDataPresentazione = cert.DataPresentazione
+        Dim oldDataScadenza = cert.DataScadenza
+        Dim oldNote = cert.Note
+
         cert.idUser = user.id
         cert.Descrizione = cDescrizione.Text
         cert.DataPresentazione = datePresentazione.Value.Date
@@ -61,6 +67,11 @@ Public Class frmCert_New
                 ' Closes the dialog. On failure it stays open for another try.
                 Me.DialogResult = Windows.Forms.DialogResult.OK
             Else
+                cert.idUser = oldIdUser
+                cert.Descrizione = oldDescrizione
+                cert.DataPresentazione = oldDataPresentazione
+                cert.DataScadenza = oldDataScadenza
+                cert.Note = oldNote
                 MessageBox.Show("Salvataggio fallito!", "Oops!", MessageBoxButtons.OK, MessageBoxIcon.Error)
             End If
 
