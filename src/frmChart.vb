@@ -39,7 +39,7 @@ Public Class frmChart
 
         ' Draws the selected tab straight away; the charts stay hidden until a populate method
         ' shows them.
-        If Disegna.Enabled Then Disegna.PerformClick()
+        If Disegna.Enabled Then CreaGrafico()
 
     End Sub
 
@@ -63,8 +63,8 @@ Public Class frmChart
         Select Case tChart.SelectedTab.Name
             ' ############## TAB ACCESSI
             Case tAccessi.Name
-                ' Errors here are swallowed and shown only when DEBUG is on, so a failed query can
-                ' leave a chart hidden or half drawn with no message.
+                ' Errors here are shown in detail only when DEBUG is on, otherwise with a short
+                ' message; a failed query can leave a chart hidden or half drawn.
                 Try
                     popolaTotAccessi(cn)
                     popolaAccessiOre(cn)
@@ -74,6 +74,9 @@ Public Class frmChart
                         ' the message is open.
                         Cursor = Cursors.Default
                         MessageBox.Show("Debug>StatAccessi: " & ex.Message, "Oops!", MessageBoxButtons.OK, MessageBoxIcon.Error)
+                    Else
+                        Cursor = Cursors.Default
+                        MessageBox.Show("Creazione grafico fallita!", "Oops!", MessageBoxButtons.OK, MessageBoxIcon.Error)
                     End If
                 End Try
                 ' ############## TAB ABBONAMENTI
@@ -84,6 +87,9 @@ Public Class frmChart
                     If DEBUG Then
                         Cursor = Cursors.Default
                         MessageBox.Show("Debug>StatAbbonamenti: " & ex.Message, "Oops!", MessageBoxButtons.OK, MessageBoxIcon.Error)
+                    Else
+                        Cursor = Cursors.Default
+                        MessageBox.Show("Creazione grafico fallita!", "Oops!", MessageBoxButtons.OK, MessageBoxIcon.Error)
                     End If
                 End Try
                 ' ############## TAB PAGAMENTI
@@ -95,6 +101,9 @@ Public Class frmChart
                     If DEBUG Then
                         Cursor = Cursors.Default
                         MessageBox.Show("Debug>StatIncassi: " & ex.Message, "Oops!", MessageBoxButtons.OK, MessageBoxIcon.Error)
+                    Else
+                        Cursor = Cursors.Default
+                        MessageBox.Show("Creazione grafico fallita!", "Oops!", MessageBoxButtons.OK, MessageBoxIcon.Error)
                     End If
                 End Try
         End Select
