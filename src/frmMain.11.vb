@@ -288,12 +288,16 @@ Partial Public Class frmMain
                                                         End If
 
                                                         Dim info As String = String.Format("{0}{1}Utilizzare i seguenti dati per accedere al menù del dispositivo:{2}{3}Num. Utente Admin: 999999{4}Password Admin: {5}", NL, NL, NL, NL, NL, admin_pwd)
+                                                        MessageBox.Show(info, "Password amministratore", MessageBoxButtons.OK, MessageBoxIcon.Information)
                                                     End If
 
                                                 Else
                                                     errors += 1
                                                     rMsg = rMsg & mdlComune.NL & "SetRingAllow failed!"
                                                 End If
+                                            Else
+                                                errors += 1
+                                                rMsg = rMsg & mdlComune.NL & "SetDoor failed!"
                                             End If
                                         Else
                                             errors += 1
@@ -442,12 +446,10 @@ Partial Public Class frmMain
     End Sub
 
     Private Sub TermSync_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles TermSync.Click
-        Dim th As New Thread(AddressOf InitTerm)
-        th.Start()
-        th.Join()
+        InitTerm()
         ' Clears the init marker after every exit of InitTerm, including the early returns and the
-        ' Catch branch, none of which reset it. Join keeps the UI thread waiting until InitTerm
-        ' has finished.
+        ' Catch branch, none of which reset it. InitTerm runs on the UI thread, so this line runs
+        ' only after it has finished.
         sync_Init = 0
     End Sub
 

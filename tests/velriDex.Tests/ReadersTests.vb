@@ -239,7 +239,9 @@ Public Class ReadersTests
                              f.Controls.OfType(Of Button).First(Function(b) b.Text = "OK").PerformClick()
                          End Sub
         Assert.True(CBool(Run("InitTerm")))
-        Assert.Contains("Digitare una password numerica compresa tra 0 e 999999", TakeMessages())
+        Dim m = TakeMessages()
+        Assert.Contains("Digitare una password numerica compresa tra 0 e 999999", m)
+        Assert.Contains("Password Admin: 4321", m)
         Dim s = Js("r3i955")
         Assert.Equal({"999999"}, s("users").Children(Of JProperty).Select(Function(p) p.Name).ToArray)
         Assert.Equal({"ADMIN", "4321", "1"}, {"name", "pwd", "group"}.Select(Function(k) CStr(s("users")("999999")(k))).ToArray)
@@ -413,7 +415,7 @@ Public Class ReadersTests
         Dim id = NewReader("R8 i955", 6, "127.0.0.81", g(1))
         Pick(id)
         Assert.False(Ui(Function() MainForm.BackupFP.Enabled))
-        ' TermSync runs InitTerm on a thread of its own and waits for it: the pin box is answered on that thread.
+        ' TermSync runs InitTerm on the UI thread: the pin box is answered there while the click waits.
         MainForm.BeginInvoke(New MethodInvoker(Sub() Click(MainForm, "TermSync_Click")))
         Dim box As Form = Nothing
         WaitFor(Function()
