@@ -331,7 +331,7 @@ Partial Public Class frmMain
         Catch ex As Exception
             lTerm.Text &= "FAIL"
             'Dirty-Fix x OpenCV
-            If tmpDev.addr <> "" Then
+            If tmpDev IsNot Nothing AndAlso tmpDev.addr <> "" Then
                 Dim tmp As String = ""
                 Select Case tmpDev.Type
                     Case ts_devices.iAcRevo         'Mantis 0003349: Revo' ha lo stesso problema???
