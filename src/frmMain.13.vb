@@ -113,6 +113,8 @@ Partial Public Class frmMain
 
         If (idUserAbb = 0) Then Return False
 
+        Dim doc As Document = Nothing
+        Dim fs As FileStream = Nothing
         Try
             Dim nomeFile As String = String.Format("{0}s{1}_", Folder.Tmp, idUserAbb)
             Dim ran As New Random()
@@ -130,8 +132,9 @@ Partial Public Class frmMain
             line.LineWidth = 0.5
 
             Dim chk As New Chunk("X", New Font(iTextSharp.text.Font.HELVETICA, 9, iTextSharp.text.Font.BOLD))
-            Dim doc As New Document(iTextSharp.text.PageSize.A4, 10, 10, 10, 10)
-            Dim nomePDF As Pdf.PdfWriter = PdfWriter.GetInstance(doc, New FileStream(nomeFile, FileMode.Create))
+            doc = New Document(iTextSharp.text.PageSize.A4, 10, 10, 10, 10)
+            fs = New FileStream(nomeFile, FileMode.Create)
+            Dim nomePDF As Pdf.PdfWriter = PdfWriter.GetInstance(doc, fs)
 
             doc.Open()
             Dim psmod As PdfContentByte = nomePDF.DirectContentUnder
@@ -184,7 +187,7 @@ Partial Public Class frmMain
                     ElseIf (indirizzo.Length = 0) Then
                         ss = vbCrLf & Cap & " " & citta & " " & prov
                     Else
-                        ss = indirizzo
+                        ss = vbCrLf & indirizzo
                     End If
                     txt = New Phrase(ss, New Font(iTextSharp.text.Font.HELVETICA, 8))
                     par.Add(txt)
@@ -405,6 +408,13 @@ Partial Public Class frmMain
             Return True
 
         Catch ex As Exception
+            If (doc IsNot Nothing AndAlso doc.IsOpen()) Then
+                Try
+                    doc.Close()
+                Catch
+                End Try
+            End If
+            If (fs IsNot Nothing) Then fs.Dispose()
             ' Errors are shown only in DEBUG builds. Otherwise the failure is reported only by
             ' returning False.
             If (DEBUG) Then MessageBox.Show(ex.Message, "pdf_scheda (idUserAbb=" & idUserAbb & ")", MessageBoxButtons.OK, MessageBoxIcon.Error)
