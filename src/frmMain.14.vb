@@ -31,6 +31,8 @@ Partial Public Class frmMain
 
         Me.Cursor = System.Windows.Forms.Cursors.WaitCursor
 
+        Dim fs As FileStream = Nothing
+
         Try
 
             ' The name uses today's date, not giorno, plus five random letters A–Z (Next's upper
@@ -81,7 +83,8 @@ Partial Public Class frmMain
             doc = New Document(PageSize.A4, 10, 10, 10, 10)
 
             'Apre Writer 
-            wri = PdfWriter.GetInstance(doc, New FileStream(pName, FileMode.Create))
+            fs = New FileStream(pName, FileMode.Create)
+            wri = PdfWriter.GetInstance(doc, fs)
 
             'Instanzio la classe contenente il Titolo che voglio sia sul tutte le pagine 
             evento = New pdfToday()
@@ -357,7 +360,7 @@ Partial Public Class frmMain
 
             ' A subscription appears when it has an expiry log on giorno or its DataFine falls on
             ' giorno.
-            dtTMP = FillFromDA("SELECT DISTINCT a.*, u.Sesso, u.Cognome || ' ' || u.Nome AS NomeUtente, s.DataOra FROM " &
+            dtTMP = FillFromDA("SELECT DISTINCT a.*, u.Sesso, u.Cognome || ' ' || u.Nome AS NomeUtente FROM " &
                                "(Link_UserAbb a INNER JOIN Utenti u ON a.idUser = u.ID) LEFT OUTER JOIN " &
                                "LogsScadenze s ON a.ID = s.idAbb WHERE a.Stato <> 2 AND u.Stato <> 2 AND ( " &
                                "date(s.DataOra) = date(@giorno) OR date(a.DataFine) = date(@giorno) ) " &
@@ -432,6 +435,7 @@ Partial Public Class frmMain
             ' The error shows only when DEBUG is set, and the caller just gets False.
             Me.Cursor = System.Windows.Forms.Cursors.Default
             If DEBUG Then MessageBox.Show("pdf_today:" & vbNewLine & ex.Message, "Debug")
+            If fs IsNot Nothing Then fs.Dispose()
             pdf_today = False
         End Try
         Me.Cursor = System.Windows.Forms.Cursors.Default
