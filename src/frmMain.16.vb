@@ -567,54 +567,57 @@ Partial Public Class frmMain
 
                     ' crea objecte Excel
                     Dim objE As New OfficeOpenXml.ExcelPackage
+                    Try
+                        ' instanzia WorkBook
+                        Dim wb1 As OfficeOpenXml.ExcelWorkbook = objE.Workbook
+                        Dim nTab = IO.Path.GetFileName(pathDest)
+                        ' The sheet is named after the file without its extension, so "iscritti.xlsx"
+                        ' gives "iscritti".
+                        nTab = nTab.Replace(IO.Path.GetExtension(pathDest), "")
+                        Dim wks1 As OfficeOpenXml.ExcelWorksheet = wb1.Worksheets.Add(nTab)
 
-                    ' instanzia WorkBook
-                    Dim wb1 As OfficeOpenXml.ExcelWorkbook = objE.Workbook
-                    Dim nTab = IO.Path.GetFileName(pathDest)
-                    ' The sheet is named after the file without its extension, so "iscritti.xlsx"
-                    ' gives "iscritti".
-                    nTab = nTab.Replace(IO.Path.GetExtension(pathDest), "")
-                    Dim wks1 As OfficeOpenXml.ExcelWorksheet = wb1.Worksheets.Add(nTab)
+                        ' saving array on worksheet
+                        For iY = 0 To UBound(aExport, 2)
+                            For ix = 0 To UBound(aExport, 1)
 
-                    ' saving array on worksheet
-                    For iY = 0 To UBound(aExport, 2)
-                        For ix = 0 To UBound(aExport, 1)
+                                ' ritorni a capo vanno rimossi
+                                Dim valCH As String = Trim(aExport(ix, iY))
+                                ' Line breaks become spaces so each value stays on one line.
+                                If valCH.IndexOf(ChrW(13)) >= 0 Then valCH = valCH.Replace(vbCr, " ")
+                                If valCH.IndexOf(ChrW(10)) >= 0 Then valCH = valCH.Replace(vbLf, " ")
 
-                            ' ritorni a capo vanno rimossi
-                            Dim valCH As String = Trim(aExport(ix, iY))
-                            ' Line breaks become spaces so each value stays on one line.
-                            If valCH.IndexOf(ChrW(13)) >= 0 Then valCH = valCH.Replace(vbCr, " ")
-                            If valCH.IndexOf(ChrW(10)) >= 0 Then valCH = valCH.Replace(vbLf, " ")
+                                ' imposta valore
+                                With wks1.Cells(iY + 1, ix + 1)
+                                    .Value = valCH
 
-                            ' imposta valore
-                            With wks1.Cells(iY + 1, ix + 1)
-                                .Value = valCH
+                                    ' ribilancia le colonne su MAX lunghezza
+                                    Dim dimItem As Double = ReportGenerator.GetTextWidthExcel(valCH, .Style.Font, wks1.Row(iY + 1).Height) / 2
+                                    If dimItem > wks1.Column(ix + 1).Width Then wks1.Column(ix + 1).Width = dimItem
 
-                                ' ribilancia le colonne su MAX lunghezza
-                                Dim dimItem As Double = ReportGenerator.GetTextWidthExcel(valCH, .Style.Font, wks1.Row(iY + 1).Height) / 2
-                                If dimItem > wks1.Column(ix + 1).Width Then wks1.Column(ix + 1).Width = dimItem
+                                    .Style.WrapText = True
+                                    .Style.ShrinkToFit = True
 
-                                .Style.WrapText = True
-                                .Style.ShrinkToFit = True
+                                    ' applica bordi
+                                    .Style.Border.BorderAround(OfficeOpenXml.Style.ExcelBorderStyle.Thin)
+                                End With
 
-                                ' applica bordi
-                                .Style.Border.BorderAround(OfficeOpenXml.Style.ExcelBorderStyle.Thin)
-                            End With
+                            Next
 
                         Next
 
-                    Next
 
+                        ' Row 1 is the header row taken from aExport.
+                        wks1.Row(1).Style.HorizontalAlignment = OfficeOpenXml.Style.ExcelHorizontalAlignment.Center
 
-                    ' Row 1 is the header row taken from aExport.
-                    wks1.Row(1).Style.HorizontalAlignment = OfficeOpenXml.Style.ExcelHorizontalAlignment.Center
+                        ' salva documento
+                        objE.SaveAs(New IO.FileInfo(pathDest))
 
-                    ' salva documento
-                    objE.SaveAs(New IO.FileInfo(pathDest))
-
-                    ' dispose EPPlus
-                    objE.Dispose()
-                    objE = Nothing
+                        ' dispose EPPlus
+                        objE.Dispose()
+                        objE = Nothing
+                    Finally
+                        If objE IsNot Nothing Then objE.Dispose()
+                    End Try
 
                     Try
                         ' proviamo ad aprire direttamente il file dopo averlo salvato..
