@@ -342,6 +342,8 @@ Partial Public Class frmMain
                         generato = numeroCasuale(random, 1, 9).ToString & numeroCasuale(random, 0, 9).ToString & numeroCasuale(random, 0, 9).ToString &
                                         numeroCasuale(random, 0, 9).ToString & numeroCasuale(random, 0, 9).ToString & numeroCasuale(random, 1, 9).ToString
 
+                        random.Dispose()
+
                         If generato.Length > 6 Then generato = generato.Substring(0, 6)
 
                         strSQL = "SELECT * FROM Utenti WHERE Stato <> 2 AND Psw LIKE @psw"
@@ -681,12 +683,15 @@ Partial Public Class frmMain
                     Exit Sub
                 End If
 
-                Dim immagine = ResizeImage(New Bitmap(op.FileName), New Size(500, 500), True, True, 60L)
+                Dim sorgente = New Bitmap(op.FileName)
+                Dim immagine = ResizeImage(sorgente, New Size(500, 500), True, True, 60L)
+                sorgente.Dispose()
 
                 ' The current image is disposed first because a Bitmap loaded from a file keeps
                 ' that file open, and SalvaFoto has to read and delete foto.bmp.
                 If Not pictCapture.Image Is Nothing Then
                     pictCapture.Image.Dispose()
+                    pictCapture.Image = Nothing
                 End If
 
                 Dim SavePath = (Folder.Iscritti & SEL_Utente.id & "\Pic\foto.bmp").Replace("\", Path.DirectorySeparatorChar)
@@ -694,6 +699,8 @@ Partial Public Class frmMain
                 If SalvaFoto(immagine, SEL_Utente.id) Then
                     pictCapture.Image = New Bitmap(SavePath)
                 End If
+
+                immagine.Dispose()
 
 
             End If
@@ -767,6 +774,12 @@ Partial Public Class frmMain
 
         Using cn = NewCN()
 
+            ' A failed query also gives Nothing, so nothing is deleted when Utenti can't be read.
+            If LeggiQueryScalar("SELECT COUNT(ID) FROM Utenti", cn) Is Nothing Then
+                MessageBox.Show("Operazione fallita!", "Oops!", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
+                Exit Sub
+            End If
+
             ' Each subfolder name must be an integer ID found in Utenti. The query ignores Stato,
             ' so any row still in the table keeps its folder.
             For Each folder As String In dirs
@@ -786,9 +799,17 @@ Partial Public Class frmMain
                     End If
 
 
-                Catch ex As Exception
+                Catch ex As Exception When TypeOf ex Is FormatException OrElse TypeOf ex Is OverflowException
                     ' non era un numero.. può esistere ma non deve essere una cartella che verrà cancellata
-                    Directory.Delete(folder, True)
+                    Try
+                        Directory.Delete(folder, True)
+                    Catch exDel As Exception
+                        MessageBox.Show(exDel.Message, "Si è verificato il seguente errore:", MessageBoxButtons.OK, MessageBoxIcon.Error)
+                    End Try
+
+                Catch ex As Exception
+                    MessageBox.Show(ex.Message, "Si è verificato il seguente errore:", MessageBoxButtons.OK, MessageBoxIcon.Error)
+                    Exit For
 
                 End Try
 
