@@ -14,7 +14,9 @@ Partial Public Class frmMain
         If listPagSosp.SelectedItems.Count = 1 Then
             ' Payments are refreshed only when the dialog closes with OK and exactly one row was
             ' clicked.
-            If New frmPagList With {.oggetto = listPagSosp.SelectedItems.Item(0).Tag}.ShowDialog() = Windows.Forms.DialogResult.OK Then forzaRefresh_Pag = True
+            Using f As New frmPagList With {.oggetto = listPagSosp.SelectedItems.Item(0).Tag}
+                If f.ShowDialog() = Windows.Forms.DialogResult.OK Then forzaRefresh_Pag = True
+            End Using
         End If
     End Sub
 
@@ -287,8 +289,7 @@ Partial Public Class frmMain
             dt.Dispose()
             'setting scadenza utenti con abbonamento assente o scaduto
 
-            Using t As SQLiteTransaction = cn.BeginTransaction
-                Dim tcmd As New SQLiteCommand(cn)
+            Using t As SQLiteTransaction = cn.BeginTransaction, tcmd As New SQLiteCommand(cn)
                 ' Links whose DataInizio is still in the future are excluded, so they are never
                 ' expired or marked used up early.
                 Dim dt3 As Data.DataTable = FillFromDA("SELECT l.*, u.ID AS uID, u.Cognome, u.Nome, a.Stato as Abb_Stato" &
