@@ -9,6 +9,8 @@ Partial Public Class frmMain
 
 #Region "UBio"
 
+    Private ReadOnly ubioLock As New Object
+
     ''' <summary>
     ''' The USB scan runs on its own thread so the window's message loop is not held up by device
     ''' enumeration. StartFindUbio records whether a search is active, and a new search task is
@@ -35,36 +37,38 @@ Partial Public Class frmMain
                                      End If
                                      StartFindUbio = False
                                  Else
-                                     If StartFindUbio = False Then
-                                         StartFindUbio = True
-                                         ' This retries Ubio_FindDevice until it connects, the
-                                         ' reader is unplugged (StartFindUbio goes False) or
-                                         ' CHIUDI is set. Between attempts it waits up to 13 steps
-                                         ' of 250 ms (t runs from 0 to 12), about 3.25 s, and
-                                         ' checks the stop conditions before each step.
-                                         t_ubio = New Task(Sub()
-                                                               Console.WriteLine("UBio task Started")
-                                                               Dim conn As Boolean = False
-                                                               Dim maxcount As Int16 = 12
-                                                               While conn = False AndAlso StartFindUbio AndAlso CHIUDI = False
-                                                                   conn = Ubio_FindDevice()
-                                                                   Dim t As Int16 = 0
-                                                                   While t <= maxcount
-                                                                       Dim lastm As DateTime
-                                                                       If (conn = True Or StartFindUbio = False Or CHIUDI = True) Then
-                                                                           Exit While
-                                                                       End If
-                                                                       t += 1
-                                                                       lastm = DateTime.UtcNow
-                                                                       ' This spins and yields until 250 ms have passed
-                                                                       ' since lastm.
-                                                                       SpinWait.SpinUntil(Function() DateTime.UtcNow >= lastm.AddMilliseconds(250))
+                                     SyncLock ubioLock
+                                         If StartFindUbio = False Then
+                                             StartFindUbio = True
+                                             ' This retries Ubio_FindDevice until it connects, the
+                                             ' reader is unplugged (StartFindUbio goes False) or
+                                             ' CHIUDI is set. Between attempts it waits up to 13 steps
+                                             ' of 250 ms (t runs from 0 to 12), about 3.25 s, and
+                                             ' checks the stop conditions before each step.
+                                             t_ubio = New Task(Sub()
+                                                                   Console.WriteLine("UBio task Started")
+                                                                   Dim conn As Boolean = False
+                                                                   Dim maxcount As Int16 = 12
+                                                                   While conn = False AndAlso StartFindUbio AndAlso CHIUDI = False
+                                                                       conn = Ubio_FindDevice()
+                                                                       Dim t As Int16 = 0
+                                                                       While t <= maxcount
+                                                                           Dim lastm As DateTime
+                                                                           If (conn = True Or StartFindUbio = False Or CHIUDI = True) Then
+                                                                               Exit While
+                                                                           End If
+                                                                           t += 1
+                                                                           lastm = DateTime.UtcNow
+                                                                           ' This spins and yields until 250 ms have passed
+                                                                           ' since lastm.
+                                                                           SpinWait.SpinUntil(Function() DateTime.UtcNow >= lastm.AddMilliseconds(250))
+                                                                       End While
                                                                    End While
-                                                               End While
-                                                               Console.WriteLine("UBio task ended, Ubio connected = " & conn)
-                                                           End Sub)
-                                         t_ubio.Start()
-                                     End If
+                                                                   Console.WriteLine("UBio task ended, Ubio connected = " & conn)
+                                                               End Sub)
+                                             t_ubio.Start()
+                                         End If
+                                     End SyncLock
                                  End If
                              End Sub) With {
             .CurrentCulture = Thread.CurrentThread.CurrentCulture
@@ -114,6 +118,7 @@ Partial Public Class frmMain
                 Ubio_CheckPlugged()
             End If
         Catch ex As Exception
+            Console.WriteLine("[Error] WndProc: " & ex.Message)
         End Try
     End Sub
 
