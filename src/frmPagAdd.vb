@@ -171,9 +171,9 @@ Public Class frmPagAdd
         End If
 
         Dim ogg As Iogg_pagabile = listOgg.Item(cOgg.SelectedIndex)
-        ' An existing pag is updated in place. Otherwise a new payment is created for the chosen
-        ' object.
-        If pag Is Nothing Then
+        ' An existing pag is updated in place if it belongs to the chosen object. Otherwise a new
+        ' payment is created for the chosen object.
+        If pag Is Nothing OrElse pag.oggetto.tipo <> ogg.tipo OrElse pag.oggetto.id <> ogg.id Then
             pag = New ia_pagamento(ogg)
         End If
         pag.Importo = importo

@@ -434,6 +434,22 @@ Public Class PlansPaymentsTests
         Dim isc1 = $"Iscrizione n.{iscr}: dal {Today.AddDays(-1):dd/MM/yyyy} al {Today.AddDays(364):dd/MM/yyyy}"
         Assert.Equal({$"Selezionare oggetto..,{isc1},{sub1}", $"Selezionare oggetto..,{isc1},{sub1}", $"Selezionare oggetto..,{sub1}", $"Selezionare oggetto..,{sub1}", $"Selezionare oggetto..,{isc1},{sub1}"}, objects.ToArray)
         Assert.Equal(2L, CLng(Scalar("SELECT COUNT(*) FROM Pagamenti WHERE idUser = @p0", u)))
+
+        ' Paying from the enrolment list presets the enrolment; choosing the subscription instead books it there.
+        OnDialog("frmIscrizioni", Sub(f)
+                                      Dim l = CType(f, frmIscrizioni)
+                                      l.listIscrizioni.Items(iscr.ToString).Selected = True
+                                      OnDialog("frmPagAdd", Sub(g)
+                                                                Dim p = CType(g, frmPagAdd)
+                                                                p.cOgg.SelectedIndex = p.listOgg.FindIndex(Function(o) o IsNot Nothing AndAlso o.tipo = cosa_paga.abbonamento)
+                                                                p.nImporto.Value = 40
+                                                                Click(p, "Salva_Click")
+                                                            End Sub)
+                                      Click(l, "IscrPag_Click")
+                                      l.Close()
+                                  End Sub)
+        Main("MostraIscritti_Click")
+        Assert.Equal($"{link},1,40", String.Join(",", Query("SELECT idOggetto, CosaPag, Importo FROM Pagamenti WHERE idUser = @p0 ORDER BY ID DESC LIMIT 1", u).Rows(0).ItemArray))
     End Sub
 
     ' Opens the payment list (Elenco pagamenti) on one member and runs act on it.
