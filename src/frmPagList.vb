@@ -249,7 +249,7 @@ Public Class frmPagList
 
         Catch ex As Exception
             ' The list is cleared so that it never shows a partial result after a failure.
-            If DEBUG Then MessageBox.Show("popolaPag > " & ex.Message)
+            MessageBox.Show("popolaPag > " & ex.Message, "Errore", MessageBoxButtons.OK, MessageBoxIcon.Error)
             listPagamenti.Items.Clear()
         Finally
             Cursor.Current = Cursors.Default
