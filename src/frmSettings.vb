@@ -395,6 +395,12 @@ Public Class frmSettings
 
         If Not dPom.Enabled Then Exit Sub
 
+        ' Afternoon cannot be 23:59, because the evening needs at least one later minute.
+        If dPom.Value.Hour = 23 And dPom.Value.Minute = 59 Then
+            dPom.Value = dPom.Value.Date.AddHours(23).AddMinutes(58)
+            Exit Sub
+        End If
+
         If dPom.Value <= dMat.Value Then
             dMat.Value = dPom.Value.AddMinutes(-1)
         End If
