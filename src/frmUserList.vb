@@ -169,6 +169,7 @@ Public Class frmUserList
         ' in base ai radiobutton CHECKED
 
         For Each row As DataRow In LL2
+            If sF <> "" AndAlso row("NomeUtente").ToString.IndexOf(sF, StringComparison.OrdinalIgnoreCase) < 0 Then Continue For
             Dim itmX As New ListViewItem
             Dim nID, nUserAbbID As Integer
             Dim nDataFine As DateTime
@@ -200,7 +201,7 @@ Public Class frmUserList
                 itmX.SubItems.Add(row("tel2").ToString)
             End If
             If nNascita = 1 Then
-                itmX.SubItems.Add(Format(CDate(row("Nascita")), "dd/MM/yyyy"))
+                itmX.SubItems.Add(If(IsDBNull(row("Nascita")), "", Format(CDate(row("Nascita")), "dd/MM/yyyy")))
             End If
             If nStato = 1 Then
                 ' An expired enrolment shows Scaduto whatever the user's state. Otherwise

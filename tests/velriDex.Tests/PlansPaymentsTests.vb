@@ -289,6 +289,9 @@ Public Class PlansPaymentsTests
                                     shown.Add(names(f))
                                     Ctl(Of RadioButton)(f, "rTutti").Checked = True
                                     shown.Add(names(f))
+                                    Ctl(Of TextBox)(f, "txUtenti_Cerca").Text = "scad"
+                                    Assert.Equal("Scaduto Anna", names(f))
+                                    Ctl(Of TextBox)(f, "txUtenti_Cerca").Text = ""
                                     Click(f, "SetColonne_Click")
                                     shown.Add(String.Join(",", Ctl(Of ListView)(f, "listUtenti").Columns.Cast(Of ColumnHeader).Select(Function(c) c.Text)))
                                     SaveAs(xlsx)
