@@ -77,11 +77,19 @@ Public Class frm_AV_Scanner
                                                    img1 = Nothing
                                                    img2 = Nothing
                                                    ' fpFeature is shared: this thread keeps overwriting
-                                                   ' it while StopScan reads it for each reading.
-                                                   If get_bio_feature(fpFeature, img1, img2) Then
+                                                   ' it between StopScan's readings; both sides lock it.
+                                                   Dim got As Boolean
+                                                   SyncLock fpFeature
+                                                       got = get_bio_feature(fpFeature, img1, img2)
+                                                   End SyncLock
+                                                   If got Then
                                                        Invoke(Sub()
+                                                                  Dim old1 = pb_preview.Image
+                                                                  Dim old2 = pb_keymap.Image
                                                                   pb_preview.Image = img1
                                                                   pb_keymap.Image = img2
+                                                                  If old1 IsNot Nothing AndAlso old1 IsNot img1 Then old1.Dispose()
+                                                                  If old2 IsNot Nothing AndAlso old2 IsNot img2 Then old2.Dispose()
                                                               End Sub)
                                                    End If
                                                End If
@@ -121,7 +129,7 @@ Public Class frm_AV_Scanner
                                               ' FormClosing cancelled the first close while this
                                               ' thread was alive; closing again now passes because
                                               ' chiudi is already True.
-                                              Me.Close()
+                                              Invoke(Sub() Me.Close())
                                           End If
                                       End Sub)
         thScan.Start()
@@ -142,7 +150,9 @@ Public Class frm_AV_Scanner
         la_log.Text = "Acquisizione in corso..."
 
         captured_bio = New AV_scanner_bio
-        captured_bio.SetFeature(fpFeature)
+        SyncLock fpFeature
+            captured_bio.SetFeature(fpFeature)
+        End SyncLock
 
         ' The loop also exits on application close, on stop_scan, or when capturing is cleared.
         Await Task.Run(Async Function()
@@ -156,19 +166,23 @@ Public Class frm_AV_Scanner
 
                                Select Case captured_bio.FeatureAmount
                                    Case 0
-                                       Pb_cattura.Value = 10
+                                       Invoke(Sub() Pb_cattura.Value = 10)
 
-                                       captured_bio.SetFeature(fpFeature)
+                                       SyncLock fpFeature
+                                           captured_bio.SetFeature(fpFeature)
+                                       End SyncLock
                                        ' The 250 ms pause lets the preview refresh fpFeature
                                        ' between readings.
                                        Await Task.Delay(250)
                                    Case 1
-                                       Pb_cattura.Value = 40
+                                       Invoke(Sub() Pb_cattura.Value = 40)
 
-                                       captured_bio.SetFeature(fpFeature)
+                                       SyncLock fpFeature
+                                           captured_bio.SetFeature(fpFeature)
+                                       End SyncLock
                                        Await Task.Delay(250)
                                    Case 2
-                                       Pb_cattura.Value = 70
+                                       Invoke(Sub() Pb_cattura.Value = 70)
                                        Await Task.Run(Sub()
                                                           captured_bio.CreateFP(fpBuff)
                                                       End Sub)
@@ -176,7 +190,7 @@ Public Class frm_AV_Scanner
                                End Select
 
                                If captured_bio.FP_Ready Then
-                                   Pb_cattura.Value = 100
+                                   Invoke(Sub() Pb_cattura.Value = 100)
                                    Await Task.Delay(250)
                                End If
 
