@@ -1543,7 +1543,7 @@ Public Module mdlClass
         Private Sub save_discipline(ByRef cn As SQLiteConnection, discipline As List(Of ia_disciplina))
             For Each d In discipline
                 ' Disc grows only by the links that were actually inserted.
-                If ScriviQuery("INSERT INTO Link_UserDisc (idDisc,idUser,idUserAbb) VALUES (@idDisc,@idUser,@idUserAbb)", cn, d.id, Me.idUser, id) Then
+                If ScriviQuery("INSERT INTO Link_UserDisc (idDisc,idUser,idUserAbb) VALUES (@idDisc,@idUser,@idUserAbb)", cn, d.id, Me.idUser, id) AndAlso discipline IsNot Disc Then
                     Disc.Add(d)
                 End If
             Next
@@ -1754,7 +1754,7 @@ Public Module mdlClass
                 s = "INSERT INTO Certificati (idUser,Descrizione,DataPresentazione,DataScadenza,[Note]) VALUES (@nUtente, @cDescrizione, @datePresentazione, @dateScadenza, @txNote)"
                 id = ScriviQueryReturnLastInsertId(s, cn, idUser, Descrizione,
                                             DataPresentazione, DataScadenza, Note)
-                Return True
+                Return id > 0
             Else
                 s = "UPDATE Certificati SET Descrizione = @desc, [Note] = @note, DataPresentazione = @dataPres, DataScadenza = @dataScad WHERE ID = @nCert"
                 Return ScriviQuery(s, cn, Descrizione, Note, DataPresentazione, DataScadenza, id)
