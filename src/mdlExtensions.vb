@@ -71,6 +71,7 @@ Friend Module mdlExtensions
         If lvwColumnSorter Is Nothing Then
             lvwColumnSorter = New mdlSorting.ListViewColumnSorter()
             listview.ListViewItemSorter = lvwColumnSorter
+            If column_number Is Nothing Then column_number = 0
             lvwColumnSorter.SortColumn = If((column_number Is Nothing), 0, column_number)
             lvwColumnSorter.Order = Windows.Forms.SortOrder.Ascending
             do_invert = False
