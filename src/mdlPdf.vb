@@ -19,6 +19,7 @@ Module mdlPdf
     ''' message is shown only when DEBUG is set.
     ''' </summary>
     Friend Function pdf_ricevuta(ByRef cn As SQLite.SQLiteConnection, pagamento As mdlClass.ia_pagamento) As Boolean
+        Dim fs As FileStream = Nothing
         Try
             ' The file name is the temp folder, "r", the payment ID, "_" and five random letters
             ' A–Z, because Next(65, 91) excludes 91. Payment 42 gives something like
@@ -35,7 +36,8 @@ Module mdlPdf
             Dim Linea As New iTextSharp.text.Chunk("X", New Font(Font.HELVETICA, 9, Font.BOLD))
             Dim Pdf As New Document(PageSize.A4, 10, 10, 10, 10)
             ' FileMode.Create overwrites a file that already has this name.
-            Dim _wrt As PdfWriter = PdfWriter.GetInstance(Pdf, New FileStream(fName, FileMode.Create))
+            fs = New FileStream(fName, FileMode.Create)
+            Dim _wrt As PdfWriter = PdfWriter.GetInstance(Pdf, fs)
             Pdf.Open()
             Dim Sotto = _wrt.DirectContentUnder
 
@@ -296,6 +298,7 @@ Module mdlPdf
         Catch ex As Exception
             ' Outside DEBUG the failure is silent, and the caller sees only False.
             If DEBUG Then MessageBox.Show(ex.Message, $"pdf_ricevuta (idPag={pagamento.id})", MessageBoxButtons.OK, MessageBoxIcon.Error)
+            If fs IsNot Nothing Then fs.Dispose()
             Return False
         End Try
     End Function
@@ -306,6 +309,7 @@ Module mdlPdf
     ''' member ID and five random letters.
     ''' </summary>
     Friend Function pdf_anagrafica(ByRef cn As SQLite.SQLiteConnection, idUtente As Integer, stampaIscrizione As Boolean, stampaCertificato As Boolean, stampaAbbonamenti As Boolean) As Boolean
+        Dim fs As FileStream = Nothing
         Try
             Dim fName As String = $"{Folder.Tmp}r{idUtente}_"
             Dim rndC As New Random
@@ -318,7 +322,8 @@ Module mdlPdf
             line.LineWidth = 0.5
             Dim Linea As New iTextSharp.text.Chunk("X", New Font(Font.HELVETICA, 9, Font.BOLD))
             Dim Pdf As New Document(PageSize.A4, 10, 10, 10, 10)
-            Dim _wrt As PdfWriter = PdfWriter.GetInstance(Pdf, New FileStream(fName, FileMode.Create))
+            fs = New FileStream(fName, FileMode.Create)
+            Dim _wrt As PdfWriter = PdfWriter.GetInstance(Pdf, fs)
             Pdf.Open()
             Dim Sotto = _wrt.DirectContentUnder
 
@@ -442,12 +447,12 @@ Module mdlPdf
             DictionaryAnagrafica.Add("Numero Card", $"{dr!Card.ToString.Trim}")
             DictionaryAnagrafica.Add("Stato", $"{stato}")
             DictionaryAnagrafica.Add("Sesso", $"{dr!Sesso.ToString.Trim}")
-            ' Date.Parse throws on a null or invalid Nascita. Unlike the receipt, that aborts the
-            ' whole sheet through the outer Catch.
-            Dim d As Date = Date.Parse(dr!Nascita)
+            ' A null or invalid Nascita leaves the value empty, so the birth row is dropped.
+            Dim d As Date
+            Dim nascitaOk As Boolean = Date.TryParse(dr!Nascita.ToString, d)
             ' "yyy" prints at least three year digits, so a four-digit year looks like yyyy, for
             ' example 05-03-1990.
-            DictionaryAnagrafica.Add("Nascita", $"{d.ToString("dd-MM-yyy")}")
+            DictionaryAnagrafica.Add("Nascita", If(nascitaOk, $"{d.ToString("dd-MM-yyy")}", ""))
             DictionaryAnagrafica.Add("Codice Fiscale", $"{dr!CodFiscale.ToString.Trim}")
             DictionaryAnagrafica.Add("Comune di Nascita", $"{dr!ComuneNascita.ToString.Trim}")
             DictionaryAnagrafica.Add("Provincia di Nascita", $"{dr!ProvNascita.ToString.Trim}")
@@ -530,10 +535,9 @@ Module mdlPdf
                     Dim dataFin = Date.Parse(dt.Rows(0)!DataFine)
                     txIscr &= $"{dataIn.ToString("dd-MM-yyy")}{NL}"
                     txIscr &= $"{dataFin.ToString("dd-MM-yyy")}{NL}"
-                    ' Start and end are inclusive. Date.Now carries the time of day, so if
-                    ' DataFine holds no time part, the enrolment already reads Scaduta during its
-                    ' last day.
-                    If Date.Now >= dataIn AndAlso Date.Now <= dataFin Then txIscr &= $"Valida{NL}" _
+                    ' Start and end are inclusive. The end check uses today's date without the
+                    ' time of day, so the enrolment still reads Valida during its last day.
+                    If Date.Now >= dataIn AndAlso Date.Now.Date <= dataFin Then txIscr &= $"Valida{NL}" _
                     Else If Date.Now > dataFin Then txIscr &= $"Scaduta{NL}" _
                     Else txIscr &= $"Non ancora in corso di validità{NL}"
                 Else
@@ -582,9 +586,9 @@ Module mdlPdf
                     Dim dataFin = Date.Parse(dt.Rows(0)!DataScadenza)
                     txCert &= $"{dataIn.ToString("dd-MM-yyy")}{NL}"
                     txCert &= $"{dataFin.ToString("dd-MM-yyy")}{NL}"
-                    ' The same inclusive window and time-of-day effect apply here as for the
+                    ' The same inclusive window and end-of-day handling apply here as for the
                     ' enrolment.
-                    If Date.Now >= dataIn AndAlso Date.Now <= dataFin Then txCert &= $"Valido{NL}" _
+                    If Date.Now >= dataIn AndAlso Date.Now.Date <= dataFin Then txCert &= $"Valido{NL}" _
                     Else If Date.Now > dataFin Then txCert &= $"Scaduto{NL}" _
                     Else txCert &= $"Non ancora in corso di validità{NL}"
                 Else
@@ -722,6 +726,8 @@ Module mdlPdf
         Catch ex As Exception
             If DEBUG Then MessageBox.Show(ex.Message, $"Pdf_anagrafica, (idUtente={idUtente})", MessageBoxButtons.OK, MessageBoxIcon.Error)
             Return False
+        Finally
+            If fs IsNot Nothing Then fs.Dispose()
         End Try
     End Function
 

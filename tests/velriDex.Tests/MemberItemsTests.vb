@@ -377,6 +377,12 @@ Public Class MemberItemsTests
         t = Pdf($"r{id}_*.pdf")
         Assert.Matches($"Certificato Medico\s+Inizio Validità: +{D(-30):dd-MM-yyyy}\s+Fine Validità: +{D(-1):dd-MM-yyyy}\s+Stato: +Scaduto", t)
         Assert.DoesNotContain("Riepilogo Abbonamenti", t)
+
+        ' On its last day the certificate is still valid.
+        Query("UPDATE Certificati SET DataScadenza = @p1 WHERE idUser = @p0 AND Descrizione = 'Ultimo'", id, D(0))
+        OnDialog("dlgExportAnagrafiche", Sub(f) Click(f, "Conferma_Click"))
+        Run("Btn_iscritto_pdf_Click")
+        Assert.Matches($"Fine Validità: +{D(0):dd-MM-yyyy}\s+Stato: +Valido", Pdf($"r{id}_*.pdf"))
     End Sub
 
     <Fact>
