@@ -65,15 +65,16 @@ Module mdlSQL
     Friend Function ScriviQuery(ByVal strQuery As String, ByRef cn As SQLiteConnection, ParamArray Args() As Object) As Boolean
         Try
             If (cn.State = ConnectionState.Closed) Then cn.Open()
-            Dim sCMD As New SQLiteCommand(strQuery, cn)
-            If Not (Args Is Nothing) Then
-                AssignSQLParameters(sCMD, Args)
-            End If
-            sCMD.ExecuteNonQuery()
+            Using sCMD As New SQLiteCommand(strQuery, cn)
+                If Not (Args Is Nothing) Then
+                    AssignSQLParameters(sCMD, Args)
+                End If
+                sCMD.ExecuteNonQuery()
+            End Using
 
             Return True
         Catch ex As Exception
-            Console.WriteLine(String.Format("[EPLSVPKE] {0}{1}{2}Query: {3}", ex.Message, mdlComune.NL, mdlComune.NL, strQuery), "Errore!")
+            Console.WriteLine(String.Format("[EPLSVPKE] {0}{1}{2}Query: {3}", ex.Message, mdlComune.NL, mdlComune.NL, strQuery))
             Return False
         End Try
     End Function
@@ -86,14 +87,15 @@ Module mdlSQL
     Friend Function ScriviQueryReturnLastInsertId(ByVal strQuery As String, ByRef cn As SQLiteConnection, ParamArray Args() As Object) As Long
         Try
             If (cn.State = ConnectionState.Closed) Then cn.Open()
-            Dim sCMD As New SQLiteCommand(strQuery, cn)
-            If Not (Args Is Nothing) Then
-                AssignSQLParameters(sCMD, Args)
-            End If
-            sCMD.ExecuteNonQuery()
+            Using sCMD As New SQLiteCommand(strQuery, cn)
+                If Not (Args Is Nothing) Then
+                    AssignSQLParameters(sCMD, Args)
+                End If
+                sCMD.ExecuteNonQuery()
+            End Using
 
         Catch ex As Exception
-            Console.WriteLine(String.Format("[LCJLU49X] [Ex]ScriviQueryReturnLastInsertId {0}{1}{2}Query: {3}", ex.Message, mdlComune.NL, mdlComune.NL, strQuery), "Errore!")
+            Console.WriteLine(String.Format("[LCJLU49X] [Ex]ScriviQueryReturnLastInsertId {0}{1}{2}Query: {3}", ex.Message, mdlComune.NL, mdlComune.NL, strQuery))
         End Try
         ' The row id is read even when the command failed, so it then reflects the last successful
         ' insert on this connection, or 0 if there was none.
@@ -131,14 +133,15 @@ Module mdlSQL
     Friend Function LeggiQueryScalar(ByVal strQuery As String, ByRef cn As SQLiteConnection, ParamArray Args() As Object) As Object
         Try
             If (cn.State = ConnectionState.Closed) Then cn.Open()
-            Dim sCMD As New SQLiteCommand(strQuery, cn)
-            If Not (Args Is Nothing) Then
-                AssignSQLParameters(sCMD, Args)
-            End If
+            Using sCMD As New SQLiteCommand(strQuery, cn)
+                If Not (Args Is Nothing) Then
+                    AssignSQLParameters(sCMD, Args)
+                End If
 
-            ' This returns DBNull for a NULL value and Nothing when no row comes back. Errors also
-            ' give Nothing.
-            Return sCMD.ExecuteScalar()
+                ' This returns DBNull for a NULL value and Nothing when no row comes back. Errors
+                ' also give Nothing.
+                Return sCMD.ExecuteScalar()
+            End Using
         Catch ex As Exception
             Console.WriteLine("[JSME110N] LeggiQueryScalar[" & strQuery & "]: " & ex.Message)
             Return Nothing
@@ -173,7 +176,7 @@ Module mdlSQL
                 ' Arrays and generic collections are spread into separate values, but a Byte()
                 ' stays a single value so it can bind as a blob.
                 If Not p.GetType.Name = "Byte[]" And (p.GetType.IsArray Or p.GetType.IsGenericType) Then
-                    ParamValues.AddRange(p)
+                    ParamValues.AddRange(CType(p, System.Collections.IEnumerable).Cast(Of Object)())
                 Else
                     ParamValues.Add(p)
                 End If
