@@ -579,7 +579,7 @@ Module mdlUpdates
                                                 ' Setting DialogResult closes the modal dialog,
                                                 ' which releases ShowDialog below. If that
                                                 ' assignment throws, the whole application exits.
-                                                d.DialogResult = DialogResult.OK
+                                                d.Invoke(New MethodInvoker(Sub() d.DialogResult = DialogResult.OK))
                                             Catch ex As Exception
                                                 Application.Exit()
                                             End Try
