@@ -126,7 +126,7 @@ Public Class pdfToday
             cell = New PdfPCell(img)
             cell.Border = PdfPCell.NO_BORDER
             cell.HorizontalAlignment = Element.ALIGN_LEFT
-            cell.VerticalAlignment = Element.ALIGN_CENTER
+            cell.VerticalAlignment = Element.ALIGN_MIDDLE
 
             htab.AddCell(cell)
 
@@ -134,7 +134,7 @@ Public Class pdfToday
             cell.PaddingTop = 15
             cell.Border = PdfPCell.NO_BORDER
             cell.HorizontalAlignment = Element.ALIGN_CENTER
-            cell.VerticalAlignment = Element.ALIGN_CENTER
+            cell.VerticalAlignment = Element.ALIGN_MIDDLE
 
             htab.AddCell(cell)
 
