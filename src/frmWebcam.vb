@@ -29,7 +29,7 @@ Public Class frmWebcam
         tmrPreview.Stop()
         Dim immagine = ResizeImage(frame, New Size(500, 500), True, True, 60L)
         ' foto.bmp is held open by the photo shown in frmMain, and SalvaFoto has to move it.
-        If frmMain.pictCapture.Image IsNot Nothing Then frmMain.pictCapture.Image.Dispose()
+        If frmMain.pictCapture.Image IsNot Nothing Then frmMain.pictCapture.Image.Dispose() : frmMain.pictCapture.Image = Nothing
         If frmMain.SalvaFoto(immagine, n_utente) Then
             frmMain.pictCapture.Image = New Bitmap((Folder.Iscritti & n_utente & "\Pic\foto.bmp").Replace("\", IO.Path.DirectorySeparatorChar))
             Me.DialogResult = Windows.Forms.DialogResult.OK
