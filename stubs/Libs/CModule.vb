@@ -1,5 +1,5 @@
 ' Stand-in for the maker's library CModule (its non-device part), which can't be had. Written
-' from the program's call sites (see shared/gaps/libs.md §c); only the members the program uses,
+' from the program's call sites; only the members the program uses,
 ' each doing real work. The device part (CModule.Devices, CKT_AV_Bio, USB) is in Devices*.vb.
 Imports System.Collections.Concurrent
 Imports System.Runtime.InteropServices

@@ -1,5 +1,5 @@
 ' Plain stand-in for the maker's reader library CModule.Devices (with CKT_AV and AVCom), which
-' can't be had: no reader exists here. Written from the program's call sites (shared/gaps/devices.md);
+' can't be had: no reader exists here. Written from the program's call sites;
 ' only the members the program calls. No traffic leaves the machine and no socket is opened: each
 ' reader is a state file reader_<name>.json in %VELRIDEX_DEVICES% (default <temp>/velridex-devices/),
 ' found by its identity (LAN: net.ip + net.port, RS232: com, USB: "usb": true); clocking records

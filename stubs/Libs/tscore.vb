@@ -1,5 +1,5 @@
 ' Stand-in for the maker's library tscore, which can't be had. Written from the program's call
-' sites (see shared/gaps/libs.md §b); only the members the program uses, each doing real work.
+' sites; only the members the program uses, each doing real work.
 Imports System.Drawing
 Imports System.Net
 Imports System.Text
