@@ -57,12 +57,11 @@ Public Class frmAdmin
         ' Password" keeps the existing password.
         adm_newPW = adm_pwd
         lAvviso.Visible = True
-        ' Loading the checkboxes above fires ck_CheckedChanged, which enables Ok. Disabling it
-        ' last makes Ok.Enabled mean "changed since opening", which Annulla_Click relies on.
-        Ok.Enabled = False
 
         'Impostazioni DataBase
         ckBackup.Checked = APP.Database.autoDump
+        ' Loading the checkboxes above fires ck_CheckedChanged, which enables Ok. Disabling it
+        ' last makes Ok.Enabled mean "changed since opening", which Annulla_Click relies on.
         Ok.Enabled = False
         ' A stored folder that is the default or fails the read/write check falls back to the
         ' default. The fallback is only written to APP.Database here, not saved.
