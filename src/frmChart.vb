@@ -69,13 +69,12 @@ Public Class frmChart
                     popolaTotAccessi(cn)
                     popolaAccessiOre(cn)
                 Catch ex As Exception
+                    ' The wait cursor is reset before the dialog so it doesn't stay on while the
+                    ' message is open.
+                    Cursor = Cursors.Default
                     If DEBUG Then
-                        ' The wait cursor is reset before the dialog so it doesn't stay on while
-                        ' the message is open.
-                        Cursor = Cursors.Default
                         MessageBox.Show("Debug>StatAccessi: " & ex.Message, "Oops!", MessageBoxButtons.OK, MessageBoxIcon.Error)
                     Else
-                        Cursor = Cursors.Default
                         MessageBox.Show("Creazione grafico fallita!", "Oops!", MessageBoxButtons.OK, MessageBoxIcon.Error)
                     End If
                 End Try
@@ -84,11 +83,10 @@ Public Class frmChart
                 Try
                     popolaAbbonamenti(cn)
                 Catch ex As Exception
+                    Cursor = Cursors.Default
                     If DEBUG Then
-                        Cursor = Cursors.Default
                         MessageBox.Show("Debug>StatAbbonamenti: " & ex.Message, "Oops!", MessageBoxButtons.OK, MessageBoxIcon.Error)
                     Else
-                        Cursor = Cursors.Default
                         MessageBox.Show("Creazione grafico fallita!", "Oops!", MessageBoxButtons.OK, MessageBoxIcon.Error)
                     End If
                 End Try
@@ -98,11 +96,10 @@ Public Class frmChart
                 Try
                     popolaIncassi(cn)
                 Catch ex As Exception
+                    Cursor = Cursors.Default
                     If DEBUG Then
-                        Cursor = Cursors.Default
                         MessageBox.Show("Debug>StatIncassi: " & ex.Message, "Oops!", MessageBoxButtons.OK, MessageBoxIcon.Error)
                     Else
-                        Cursor = Cursors.Default
                         MessageBox.Show("Creazione grafico fallita!", "Oops!", MessageBoxButtons.OK, MessageBoxIcon.Error)
                     End If
                 End Try
