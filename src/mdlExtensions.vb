@@ -72,7 +72,7 @@ Friend Module mdlExtensions
             lvwColumnSorter = New mdlSorting.ListViewColumnSorter()
             listview.ListViewItemSorter = lvwColumnSorter
             If column_number Is Nothing Then column_number = 0
-            lvwColumnSorter.SortColumn = If((column_number Is Nothing), 0, column_number)
+            lvwColumnSorter.SortColumn = column_number.Value
             lvwColumnSorter.Order = Windows.Forms.SortOrder.Ascending
             do_invert = False
         Else
