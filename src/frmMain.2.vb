@@ -560,7 +560,7 @@ Partial Public Class frmMain
 
         listLettori.Items.Clear()
         listLettori.Enabled = True
-        SEL_Abb_ID = 0
+        SEL_Term_ID = 0
 
         strQ = "SELECT ID,Descrizione FROM Lettori WHERE Stato <> 2 ORDER BY ID"
 

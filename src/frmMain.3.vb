@@ -42,6 +42,7 @@ Partial Public Class frmMain
             rb_abb_giorni_illimitati.Checked = True
             nud_abb_giorni.Value = 10
             rb_abb_ingressi_illimitati.Checked = True
+            nud_abb_ingressi.Value = 1
             ckAbbMat.Checked = True
             ckAbbPom.Checked = True
             ckAbbSera.Checked = True

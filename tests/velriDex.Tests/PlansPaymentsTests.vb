@@ -157,6 +157,12 @@ Public Class PlansPaymentsTests
         Assert.Equal(tag & "Dieci,1,10,8,2,6,1,1", PlanRow(tri))
         Assert.Equal(tag & "Dieci|0|0|Bloccato", Listed(tri))
         Assert.EndsWith($"Modifica abbonamento n.{tri}: '{tag}Dieci'", Logs(tag))
+        ' The readers' tab reloads its list; back on the plans the plan is still the one chosen.
+        Ui(Sub()
+               MainForm.tabWellness.SelectedTab = MainForm.tabLettori
+               MainForm.tabWellness.SelectedTab = MainForm.tabAbbonamenti
+               Assert.Equal({tri.ToString}, MainForm.listAbbonamenti.SelectedItems.Cast(Of ListViewItem).Select(Function(i) i.Name))
+           End Sub)
     End Sub
 
     <Fact>
@@ -171,6 +177,9 @@ Public Class PlansPaymentsTests
                Click(MainForm, "AbbSalva_Click")
            End Sub)
         Assert.Equal(0L, CLng(Scalar("SELECT Ingressi FROM Abbonamenti WHERE Descrizione = @p0", tag & "Nuovo")))
+        ' Shown, its entry limit box offers the default, not the limit of the plan shown before.
+        PickPlan(Id("SELECT ID FROM Abbonamenti WHERE Descrizione = @p0", tag & "Nuovo"))
+        Assert.Equal(1D, Ui(Function() MainForm.nud_abb_ingressi.Value))
     End Sub
 
     <Fact>
