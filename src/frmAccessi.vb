@@ -105,6 +105,7 @@ Public Class frmAccessi
 
     Private Sub cUtenti_SelectedIndexChanged(sender As Object, e As EventArgs) Handles cUtenti.SelectedIndexChanged
         If cUtenti.SelectedIndex = 0 Then
+            nUser = 0
             popolaAccessi(0)
         Else
             ' nUser is kept up to date so that the refresh after an edit or a delete reloads the

@@ -166,7 +166,14 @@ Public Class frmNuovoAccesso
                 accesso.idAbb = abbo.id
                 accesso.DataOra = quando
                 If nuovo Then
-                    If accesso.save(CN, False) Then mdlComune.ScriviLog(String.Format("Accesso registrato per iscritto n.{0} su abbonamento n.{1}: data/ora {2}", accesso.idUser, accesso.idAbb, Format(accesso.DataOra, "dd/MM/yyyy HH:mm")), CN)
+                    If accesso.save(CN, False) Then
+                        mdlComune.ScriviLog(String.Format("Accesso registrato per iscritto n.{0} su abbonamento n.{1}: data/ora {2}", accesso.idUser, accesso.idAbb, Format(accesso.DataOra, "dd/MM/yyyy HH:mm")), CN)
+                    Else
+                        ' Nothing was stored: the dialog stays open and a new Salva inserts again.
+                        accesso = Nothing
+                        MessageBox.Show("Operazione fallita!", "Oops!", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
+                        Exit Sub
+                    End If
                 Else
                     If accesso.save(CN, False) Then
                         accesso.reset_abb_state(CN, abbo.id)

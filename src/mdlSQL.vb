@@ -96,9 +96,9 @@ Module mdlSQL
 
         Catch ex As Exception
             Console.WriteLine(String.Format("[LCJLU49X] [Ex]ScriviQueryReturnLastInsertId {0}{1}{2}Query: {3}", ex.Message, mdlComune.NL, mdlComune.NL, strQuery))
+            ' A failed command gives 0, which every caller reads as "not inserted".
+            Return 0
         End Try
-        ' The row id is read even when the command failed, so it then reflects the last successful
-        ' insert on this connection, or 0 if there was none.
         Return cn.LastInsertRowId
     End Function
     ''' <summary>

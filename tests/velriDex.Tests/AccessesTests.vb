@@ -124,6 +124,30 @@ Public Class AccessesTests
         Assert.Contains("Sono già presenti degli accessi per l'utente, abbonamento e giorno selezionato.", msgs)
         Assert.Equal(2, msgs.Split({"Accesso memorizzato correttamente!"}, StringSplitOptions.None).Length - 1)
         Assert.True(CLng(Scalar("SELECT COUNT(*) FROM LogsOp WHERE Log LIKE @p0", $"Accesso registrato per iscritto n.{u} su abbonamento n.{a}:%")) = 2)
+
+        ' A save the database refuses is reported, the dialog stays, and the next Salva stores the access once.
+        Query($"CREATE TRIGGER x1_rifiuta BEFORE INSERT ON Accessi WHEN NEW.idUser = {u} BEGIN SELECT RAISE(ABORT, 'rifiutato'); END")
+        Dialog("frmNuovoAccesso", Sub() Ui(Sub() Click(MainForm, "RegAccesso_Click")),
+               Sub(f)
+                   Dim n = CType(f, frmNuovoAccesso)
+                   Pick(n.cUtenti, u)
+                   Pick(n.cAbbonamenti, a)
+                   Answers.Enqueue("Yes")
+                   Click(n, "Salva_Click")
+                   Assert.Equal(DialogResult.None, n.DialogResult)
+                   Query("DROP TRIGGER x1_rifiuta")
+                   Answers.Enqueue("Yes")
+                   Click(n, "Salva_Click")
+               End Sub)
+        Assert.Equal(3L, count())
+        msgs = TakeMessages()
+        Assert.Contains("Operazione fallita!", msgs)
+        Assert.Equal(1, msgs.Split({"Accesso memorizzato correttamente!"}, StringSplitOptions.None).Length - 1)
+        ' A failed insert gives 0, not the id of the connection's last insert.
+        Using cn = NewCN()
+            Dim d = ScriviQueryReturnLastInsertId("INSERT INTO Discipline (Descrizione) VALUES ('X1')", cn)
+            Assert.Equal(0L, ScriviQueryReturnLastInsertId("INSERT INTO Discipline (ID, Descrizione) VALUES (@id, 'X1 bis')", cn, d))
+        End Using
     End Sub
 
     <Fact>
@@ -134,6 +158,10 @@ Public Class AccessesTests
         Dim mattina = Acc(u, a1, Today.AddHours(9))
         Dim sera = Acc(u, a1, Today.AddHours(19))
         Dim vecchio = Acc(u, a1, Today.AddDays(-200).AddHours(9))
+        Dim altri = NewUser("Altri")
+        Dim ab = NewAbb(altri, "X2 Altro")
+        Dim altro1 = Acc(altri, ab, Today.AddHours(10))
+        Dim altro2 = Acc(altri, ab, Today.AddHours(11))
         Dialog("frmAccessi", Sub() Ui(Sub() Click(MainForm, "ListAccessi_Click")),
                Sub(f)
                    Dim h = CType(f, frmAccessi)
@@ -168,6 +196,11 @@ Public Class AccessesTests
                               Click(g, "Canc_Click")
                           End Sub)
                    Assert.Empty(h.listAccessi.Items)
+                   h.cUtenti.SelectedIndex = 0
+                   h.listAccessi.Items(CStr(altro1)).Selected = True
+                   Answers.Enqueue("Yes")
+                   Click(h, "EliminaToolStripMenuItem_Click")
+                   Assert.Contains(CStr(altro2), Ids(h.listAccessi))
                End Sub)
         Assert.True(Logged($"Eliminato accesso n.{sera} per iscritto n.{u}") AndAlso Logged($"Eliminato accesso n.{mattina} per iscritto n.{u}"))
         Assert.Equal(a2, CInt(Scalar("SELECT idAbb FROM Accessi WHERE ID = @p0", mattina)))
