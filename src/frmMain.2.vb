@@ -215,9 +215,9 @@ Partial Public Class frmMain
                             frmScreen1.updLogo()
                         End With
                     Catch ex As Exception
-                        ' The defaults are 4 for delay and 0 for mainTerm. A failed write ends the
-                        ' program.
-                        Dim abb_str3 As String = "INSERT INTO Settings VALUES (7, 'DualScreen', '1111100000000000', '4', '0', 'Ciao, <nome>!', '', '', '', '', '')"
+                        ' The unreadable row is replaced by the defaults, 4 for delay and 0 for
+                        ' mainTerm. A failed write ends the program.
+                        Dim abb_str3 As String = "DELETE FROM Settings WHERE Cod = 7; INSERT INTO Settings VALUES (7, 'DualScreen', '1111100000000000', '4', '0', 'Ciao, <nome>!', '', '', '', '', '')"
 
                         If Not ScriviQuery(abb_str3, cn) Then
                             End

@@ -426,6 +426,29 @@ Public Class StartTests
         End Try
     End Sub
 
+    ' D2 from the exe: a dual-screen row that can't be read is replaced by the defaults at the start, not kept beside them.
+    <Fact>
+    Public Sub D2_AnUnreadableDualScreenRowIsReplacedByTheDefaultsAtTheStart()
+        Dim data = Path.Combine(Root, "d2exe", "data") & Path.DirectorySeparatorChar
+        Directory.CreateDirectory(data)
+        Query("VACUUM INTO @p0", data & "dbWellness.sqlite")
+        OnDb(data & "dbWellness.sqlite", Sub() Query("UPDATE Settings SET Val2 = 'dieci' WHERE Cod = 7; INSERT INTO Strutture (Descrizione, Stato) VALUES ('Palestra D2', 1)"))
+        Dim rows = Function()
+                       Using cn As New SQLiteConnection($"Data Source={data}dbWellness.sqlite"), c As New SQLiteCommand("SELECT group_concat(Val1 || '/' || Val2, ' ') FROM Settings WHERE Cod = 7", cn)
+                           cn.Open()
+                           Return c.ExecuteScalar().ToString
+                       End Using
+                   End Function
+        Try
+            Exe("d2exe")
+            XDo($"windowfocus --sync {Win("Benvenuti")} key Tab Tab Tab Tab Tab Return")
+            Until(Function() rows().Contains("/4"), "the start did not reach the dual screen", 60)
+            Assert.Equal("1111100000000000/4", rows())
+        Finally
+            EndExe("d2exe")
+        End Try
+    End Sub
+
     ' import_from_mdb can't run under Mono (an OleDbConnection throws "OleDb is not implemented" and its finalizer
     ' then ends the process): its steps after the Jet reads, on a table read the same way from SQLite.
     <Fact>
