@@ -39,6 +39,9 @@ Public Class frmDevice_AV_net
                               frmDevice_AV_net_Load_sub(AV)
                               pan_rete.Visible = True
                           End Sub)
+            Else
+                ' Chiudi was pressed during the wait: the form closes now that the wait is over.
+                Me.Invoke(Sub() Me.Close())
             End If
         Catch ex As Exception
             Console.WriteLine("wait_for_tutto_libero morto male")
@@ -254,7 +257,7 @@ Public Class frmDevice_AV_net
 
     Private Sub Chiudi_Click(sender As Object, e As EventArgs) Handles Chiudi.Click
         ' While the wait thread runs, closing only raises chiudimi and disables the button. The
-        ' thread then ends without loading the settings.
+        ' thread then ends without loading the settings and closes the form.
         If Not th_wait.IsAlive Then
             Me.Close() : Exit Sub
         End If
@@ -267,9 +270,11 @@ Public Class frmDevice_AV_net
 
     End Sub
     Private Sub Bu_SetPort_sub(AV As CModule.Devices.IAVInterop)
-        ' Short.Parse accepts only -32768 to 32767, so the port text must be in that range. The
-        ' SDK reports success with 1.
-        If AV.CKT_SetDevicePort(0, Short.Parse(Tb_Port.Text)) = 1 Then
+        ' The port is passed as a Short, so the text must be a number from -32768 to 32767;
+        ' anything else is refused as the addresses are. The SDK reports success with 1.
+        Dim port As Short
+        If Not Short.TryParse(Tb_Port.Text, port) Then MessageBox.Show("Porta non valida") : Tb_Port.Focus() : Exit Sub
+        If AV.CKT_SetDevicePort(0, port) = 1 Then
             MessageBox.Show("Port Set correctly")
         Else
             MessageBox.Show("SDK Returned Error")

@@ -489,16 +489,30 @@ Public Class ReadersTests
                Click(w, "setMask_Click")
                Ctl(Of TextBox)(w, "txGate").Text = "127.0.0.1"
                Click(w, "setGate_Click")
+               Ctl(Of TextBox)(w, "Tb_Port").Text = ""
+               Click(w, "Bu_SetPort_Click")
                Ctl(Of TextBox)(w, "Tb_Port").Text = "5020"
                Click(w, "Bu_SetPort_Click")
                Ctl(Of ComboBox)(w, "Cb_ConnectionState").Text = "Client"
                Click(w, "Button1_Click_1")
                Click(w, "Chiudi_Click")
            End Sub)
-        Assert.Equal("Indirizzo IP non valido | Nuovo IP: 127.0.0.91 | Subnet Mask non valido | Nuovo Gateway: 127.0.0.1 | Port Set correctly", TakeMessages())
+        Assert.Equal("Indirizzo IP non valido | Nuovo IP: 127.0.0.91 | Subnet Mask non valido | Nuovo Gateway: 127.0.0.1 | Porta non valida | Port Set correctly", TakeMessages())
         Dim n = Js("r9")("net")
         Assert.Equal({"127.0.0.91", "255.255.255.0", "127.0.0.1", "5020", "1"}, {"ip", "mask", "gw", "port", "mode"}.Select(Function(k) CStr(n(k))).ToArray)
         WaitFor(Function() sync_Init = 0)
+
+        ' Chiudi while other reader work runs: the form closes once the wait ends.
+        sync_Bio = 1
+        Try
+            Pick(id)
+            MainForm.BeginInvoke(New MethodInvoker(Sub() Click(MainForm, "bu_usb_net_set_Click")))
+            WaitFor(Function() Ui(Function() Application.OpenForms.OfType(Of frmDevice_AV_net).Any(Function(f) Ctl(Of Label)(f, "la_wait").Text.StartsWith("ATTESA"))))
+            Ui(Sub() Click(Application.OpenForms.OfType(Of frmDevice_AV_net).First, "Chiudi_Click"))
+        Finally
+            sync_Bio = 0
+        End Try
+        WaitFor(Function() Ui(Function() Not Application.OpenForms.OfType(Of frmDevice_AV_net).Any))
 
         File.WriteAllText(Path.Combine(Dev, "reader_r9.json"), "{""online"": true, ""usb"": true}")
         net()
