@@ -131,13 +131,16 @@ Partial Public Class frmMain
                                             Console.WriteLine("DBG-scaricaAccessi-record save FAIL")
                                         End If
                                     Next
+                                Else
+                                    Exit For
                                 End If
                             Next
                             forzaRefresh_Accessi = True
-                            ' The reader's log is cleared only after the whole loop has run. An
-                            ' exception before this point skips the clear, so the records stay on
-                            ' the reader for the next download.
-                            TCVIOACCESS_COM.CVClearEventInfo(0, recordNumber)
+                            ' The reader's log is cleared only after the whole loop has run and
+                            ' every batch was read. A failed read, or an exception before this
+                            ' point, skips the clear, so the records stay on the reader for the
+                            ' next download.
+                            If recordNumber = 0 Then TCVIOACCESS_COM.CVClearEventInfo(0, recordNumber)
                             lTerm.Text &= "OK"
                             Return True
                         Else
