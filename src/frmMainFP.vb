@@ -32,8 +32,12 @@ Partial Public Class frmMain
                                  ' its loops.
                                  If Not ListOfUSB.Any(Function(u As USB.USBDeviceInfo) u.VID = "0483" AndAlso u.PnpDeviceID = "5720") Then
                                      If StartFindUbio Then
-                                         User_regFP.Enabled = False
-                                         User_regFP_2.Enabled = False
+                                         ' This runs on the scan thread, so the buttons are
+                                         ' disabled through Invoke on the UI thread.
+                                         Me.Invoke(Sub()
+                                                       User_regFP.Enabled = False
+                                                       User_regFP_2.Enabled = False
+                                                   End Sub)
                                      End If
                                      StartFindUbio = False
                                  Else
