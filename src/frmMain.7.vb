@@ -185,17 +185,24 @@ Partial Public Class frmMain
             ' aspetto che nessun'altra bio stia funzionando 
             ' oppure che mi sia stata accodata una richiesta sync
 
-            While sync_Apri Or sync_Init Or sync_Term Or sync_Bio
-            End While
-            sync_Utenti = True
+            ' The check and the claim are taken under one lock, which the download thread takes
+            ' for its own claim, so the two never both find the flags clear.
+            SyncLock syncFlagsLock
+                While sync_Apri Or sync_Init Or sync_Term Or sync_Bio
+                    Threading.Thread.Sleep(50)
+                End While
+                sync_Utenti = True
+            End SyncLock
 
-            lTerm.Text = "Refresh Abbonamenti.."
+            ' The label belongs to the UI thread. BeginInvoke does not wait for it, as the UI
+            ' thread may itself be waiting for sync_Utenti to clear (InitTerm).
+            BeginInvoke(Sub() lTerm.Text = "Refresh Abbonamenti..")
 
             If aggiornaUtenti(cn) Then
-                lTerm.Text &= "OK"
+                BeginInvoke(Sub() lTerm.Text &= "OK")
                 FailCounter = 0
             Else
-                lTerm.Text &= "FAIL"
+                BeginInvoke(Sub() lTerm.Text &= "FAIL")
                 FailCounter += 1
             End If
             sync_Utenti = False
@@ -409,9 +416,12 @@ Partial Public Class frmMain
                             If tmp_aproID > 0 Then
                                 AzionaLettore(tmp_aproID)
                             End If
-                            While sync_Apri Or sync_Init Or sync_Utenti Or sync_Bio
-                            End While
-                            sync_Term = LvTerm.Name
+                            SyncLock syncFlagsLock
+                                While sync_Apri Or sync_Init Or sync_Utenti Or sync_Bio
+                                    Threading.Thread.Sleep(50)
+                                End While
+                                sync_Term = LvTerm.Name
+                            End SyncLock
                             If Not bgScarico.IsBusy Then bgScarico.RunWorkerAsync(LvTerm.Name)
                             While bgScarico.IsBusy
                             End While

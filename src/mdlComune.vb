@@ -53,6 +53,8 @@ Module mdlComune
     Friend sync_Apri As Integer
     Friend sync_Init As Integer
     Friend sync_Bio As Integer
+    ' Taken by the users and download threads to check the flags and claim theirs in one step.
+    Friend ReadOnly syncFlagsLock As New Object
 #End Region
 
     'Lista icone
