@@ -182,6 +182,9 @@ Public Class frmNuovoAccesso
                         If abbo.id <> startAbb Then accesso.reset_abb_state(CN, startAbb)
                         mdlComune.ScriviLog(String.Format("Accesso modificato: iscritto n.{0}, abb.originale: {1}, abb.applicato: {2}, data/ora: {3}", accesso.idUser, startAbb, accesso.idAbb, Format(accesso.DataOra, "dd/MM/yyyy HH:mm")), CN)
                         frmMain.forzaRefresh_Abb = True
+                    Else
+                        MessageBox.Show("Operazione fallita!", "Oops!", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
+                        Exit Sub
                     End If
                 End If
             End Using

@@ -181,6 +181,13 @@ Public Class AccessesTests
                               Dim n = CType(g, frmNuovoAccesso)
                               Assert.False(n.cUtenti.Enabled)
                               Pick(n.cAbbonamenti, a2)
+                              ' A change the database refuses is reported and the dialog stays.
+                              Query($"CREATE TRIGGER x2_rifiuta BEFORE UPDATE ON Accessi WHEN OLD.ID = {mattina} BEGIN SELECT RAISE(ABORT, 'rifiutato'); END")
+                              Answers.Enqueue("Yes")
+                              Click(n, "Salva_Click")
+                              Query("DROP TRIGGER x2_rifiuta")
+                              Assert.Equal(DialogResult.None, n.DialogResult)
+                              Assert.Contains("Operazione fallita!", TakeMessages())
                               Answers.Enqueue("Yes")
                               Click(n, "Salva_Click")
                           End Sub)
