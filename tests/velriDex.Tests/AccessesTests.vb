@@ -108,11 +108,17 @@ Public Class AccessesTests
         Dim count = Function() CLng(Scalar("SELECT COUNT(*) FROM Accessi WHERE idUser = @p0 AND idAbb = @p1 AND idTerm = 0 AND Stato = 1", u, a))
         Assert.False(enabledEarly)
         Assert.Equal(1L, count())
-        Dialog("frmNuovoAccesso", Sub() Ui(Sub() Click(MainForm, "RegAccesso_Click")),
-               Sub(f)
-                   Dim n = CType(f, frmNuovoAccesso)
-                   Pick(n.cUtenti, u)
-                   Pick(n.cAbbonamenti, a)
+        ' Opens "Registra accesso" with the member and the subscription chosen, then acts on it.
+        Dim manual = Sub(act As Action(Of frmNuovoAccesso))
+                         Dialog("frmNuovoAccesso", Sub() Ui(Sub() Click(MainForm, "RegAccesso_Click")),
+                                Sub(f)
+                                    Dim n = CType(f, frmNuovoAccesso)
+                                    Pick(n.cUtenti, u)
+                                    Pick(n.cAbbonamenti, a)
+                                    act(n)
+                                End Sub)
+                     End Sub
+        manual(Sub(n)
                    Answers.Enqueue("No")
                    Click(n, "Salva_Click")
                    Assert.Equal(1L, count())
@@ -127,11 +133,7 @@ Public Class AccessesTests
 
         ' A save the database refuses is reported, the dialog stays, and the next Salva stores the access once.
         Query($"CREATE TRIGGER x1_rifiuta BEFORE INSERT ON Accessi WHEN NEW.idUser = {u} BEGIN SELECT RAISE(ABORT, 'rifiutato'); END")
-        Dialog("frmNuovoAccesso", Sub() Ui(Sub() Click(MainForm, "RegAccesso_Click")),
-               Sub(f)
-                   Dim n = CType(f, frmNuovoAccesso)
-                   Pick(n.cUtenti, u)
-                   Pick(n.cAbbonamenti, a)
+        manual(Sub(n)
                    Answers.Enqueue("Yes")
                    Click(n, "Salva_Click")
                    Assert.Equal(DialogResult.None, n.DialogResult)
