@@ -236,11 +236,11 @@ Partial Public Class frmMain
         While Not CHIUDI
 
             If first Then
-                If disegnaTerm() Then
+                If Invoke(New Func(Of Boolean)(AddressOf disegnaTerm)) Then
                     first = False
                 Else
                     AggiornaFailCounter += 1
-                    listMainTerm.Items.Clear()
+                    Invoke(Sub() listMainTerm.Items.Clear())
                 End If
             End If
 

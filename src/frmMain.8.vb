@@ -304,7 +304,7 @@ Partial Public Class frmMain
     ''' Reloads the reader and updates its icon: 4 when sync is off, 0 when unreachable, 2 when
     ''' reachable. Icon 1 is kept while the reader answers. It returns False only on an exception.
     ''' </summary>
-    Private Function aggiornaTerm(ByRef lwi_device As ListViewItem) As Boolean
+    Private Function aggiornaTerm(ByVal lwi_device As ListViewItem) As Boolean
         Try
             Dim t As w_device = lwi_device.Tag
             t.reload()
@@ -313,16 +313,16 @@ Partial Public Class frmMain
                 If pingTerm(t) Then
                     ' Image 1, set elsewhere, is not overwritten by a successful ping.
                     If lwi_device.ImageIndex <> 1 Then
-                        lwi_device.ImageIndex = 2
+                        Invoke(Sub() lwi_device.ImageIndex = 2)
                     End If
                 Else
                     If lwi_device.ImageIndex <> 0 Then
-                        lwi_device.ImageIndex = 0
+                        Invoke(Sub() lwi_device.ImageIndex = 0)
                     End If
                 End If
             Else
                 If lwi_device.ImageIndex <> 4 Then
-                    lwi_device.ImageIndex = 4
+                    Invoke(Sub() lwi_device.ImageIndex = 4)
                 End If
             End If
         Catch ex As Exception
