@@ -6,9 +6,10 @@ cd "$(dirname "$0")"
 export MONO_IOMAP=all
 log=$(mktemp)
 # Now and then Mono dies in native code (a corrupted heap found as libgdiplus or SQLite frees memory, at any test)
-# and may then hang in its crash reporter: such a run is cut off after 15 minutes and, having no result, run once more.
-for try in 1 2; do
-  timeout -k 10 900 xvfb-run -a -s "-screen 0 1280x1024x24" dotnet test tests/velriDex.Tests/velriDex.Tests.vbproj --logger "console;verbosity=normal" 2>&1 | tee "$log"
+# and may then hang in its crash reporter: such a run is cut off after 10 minutes and, having no result, run again,
+# up to three runs in all.
+for try in 1 2 3; do
+  timeout -k 10 600 xvfb-run -a -s "-screen 0 1280x1024x24" dotnet test tests/velriDex.Tests/velriDex.Tests.vbproj --logger "console;verbosity=normal" 2>&1 | tee "$log"
   rc=${PIPESTATUS[0]}
   grep -q "Native Crash Reporting" "$log" || break
   pkill -KILL -f testhost.net48.exe
